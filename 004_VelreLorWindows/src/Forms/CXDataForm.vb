@@ -93,7 +93,7 @@ Inherits CXWinFormBase
             Catch
 
                 Select Case fld.FieldControlCategory
-                    Case FieldControlCategoryEnum.cdcLookup
+                    Case FieldControlCategoryEnum.fcComboListEdit
                         ' Members is never assigned, so the lookup method named by FieldDomainName
                         ' is invoked with no arguments. The first table must have at least two
                         ' columns: column 0 is the value member and column 1 is the display
@@ -112,11 +112,11 @@ Inherits CXWinFormBase
                 ' Unmatched alignments leave MyAlign at its default, HorizontalAlignment.Left.
                 ' Controls without TextAlign are skipped silently.
                 Select Case fld.FieldControlAlign
-                    Case FieldControlAlignEnum.cdaLeft
+                    Case FieldControlAlignEnum.fcLeft
                         MyAlign = HorizontalAlignment.Left
-                    Case FieldControlAlignEnum.cdaCenter
+                    Case FieldControlAlignEnum.fcCenter
                         MyAlign = HorizontalAlignment.Center
-                    Case FieldControlAlignEnum.cdaRight
+                    Case FieldControlAlignEnum.fcRight
                         MyAlign = HorizontalAlignment.Right
                 End Select
 

@@ -30,7 +30,7 @@ Public Class CXMdiChildForm
         End Set
     End Property
 
-    Public Sub Navigate(ByVal NavigationType As CXRecordNavigation, Optional ByVal lngPos As Long = 0) Implements VelreLor.Common.UserInterface.IDataForm.Navigate
+    Public Sub Navigate(ByVal NavigationType As CXRecordNavigation, Optional ByVal lngPos As Long = 0) Implements IDataForm.Navigate
 
         Select Case NavigationType
             Case CXRecordNavigation.rnFirst
@@ -56,36 +56,36 @@ Public Class CXMdiChildForm
         DataBind()
     End Sub
 
-    Public Sub Custom(ByVal cmdArgs As Object) Implements VelreLor.Common.UserInterface.IDataForm.Custom
+    Public Sub Custom(ByVal cmdArgs As Object) Implements IDataForm.Custom
         'Do not use it, reserved for future versions
     End Sub
-    Public Sub Delete() Implements VelreLor.Common.UserInterface.IDataForm.Delete
+    Public Sub Delete() Implements IDataForm.Delete
         'This command delete the current record
         CurrentRow.Delete()
     End Sub
-    Public Sub DeleteChild() Implements VelreLor.Common.UserInterface.IDataForm.DeleteChild
+    Public Sub DeleteChild() Implements IDataForm.DeleteChild
         'This command delete the current child record
         DeleteRow()
 
     End Sub
-    Public Sub EditChild() Implements VelreLor.Common.UserInterface.IDataForm.EditChild
+    Public Sub EditChild() Implements IDataForm.EditChild
         EditRow()
     End Sub
-    Public Sub Insert() Implements VelreLor.Common.UserInterface.IDataForm.Insert
+    Public Sub Insert() Implements IDataForm.Insert
         InsertForm()
 
     End Sub
-    Public Sub InsertChild() Implements VelreLor.Common.UserInterface.IDataForm.InsertChild
+    Public Sub InsertChild() Implements IDataForm.InsertChild
         AddRow()
     End Sub
-    Public ReadOnly Property BOF() As Boolean Implements VelreLor.Common.UserInterface.IDataForm.BOF
+    Public ReadOnly Property BOF() As Boolean Implements IDataForm.BOF
         'This property indicates that the current row pointer points to the first row in the collection
         Get
             ' Also true for a negative position, such as the -1 from rnLast on an empty table.
             Return mlngPos <= 0
         End Get
     End Property
-    Public ReadOnly Property EOF() As Boolean Implements VelreLor.Common.UserInterface.IDataForm.EOF
+    Public ReadOnly Property EOF() As Boolean Implements IDataForm.EOF
         'This property indicates that the current row pointer points to the last row in the collection
         Get
             ' With no DataSource, EOF is False, while BOF depends only on the position.
@@ -97,7 +97,7 @@ Public Class CXMdiChildForm
         End Get
     End Property
 
-    Public ReadOnly Property FormAttributes() As CXFormAttributes Implements VelreLor.Common.UserInterface.IDataForm.FormAttributes
+    Public ReadOnly Property FormAttributes() As CXFormAttributes Implements IDataForm.FormAttributes
         Get
             Return mintFormAttributes
         End Get

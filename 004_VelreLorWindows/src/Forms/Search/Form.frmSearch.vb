@@ -14,7 +14,7 @@ Partial Public Class frmSearch
     Dim mobjDS As DataSet
     Dim mobjDSFields As Data.DataSet
     Dim mLastLoc As Long
-    Dim mobjLookups As VelreLor.Common.CollectionEx
+    Dim mobjLookups As CollectionEx
     Private mstrFilterName As String
 
     Public Sub New()
@@ -318,7 +318,7 @@ Partial Public Class frmSearch
         objLay = CType(coreLayoutClass.CXObjectLays(mstrObjectName), VelreLor.Common.UserInterface.CXObjectLay)
         Dim objField As CXField
         objField = CType(objLay.Columns(objLay.GetNameByField(strFieldName)), CXField)
-        If objField.FieldControlCategory = FieldControlCategoryEnum.FieldControlCategoryDropdown Then
+        If objField.FieldControlCategory = FieldControlCategoryEnum.fcComboListEdit Then
             Try
                 ' FieldDomainName names a method on LookupObject, called by reflection with no
                 ' arguments. Any failure leaves the field without a lookup list.
