@@ -67,3 +67,13 @@ Public Enum FieldControlCategoryEnum
     fcFontPick
     fcLabel
 End Enum
+
+''' <summary>
+''' Values of a layout toolbar button's Style (CXTButton.Style).
+''' </summary>
+Public Enum CXButtonStyle
+    cxNormal
+    cxLatch
+    cxRadioButton
+    cxSeparator
+End Enum

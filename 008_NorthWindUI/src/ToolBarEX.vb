@@ -18,7 +18,7 @@ Public Class ToolbarEx
     ''' Maps each layout button key to the index returned by Buttons.Add; every lookup below
     ''' assumes the layout defined a button with that key.
     ''' </summary>
-    Private mobjKeys As CollectionEx
+    Private mobjKeys As VelreLor.Common.UserInterface.CollectionEx
 
     Public Sub New()
         ' Call the default constructor first
@@ -60,7 +60,7 @@ Public Class ToolbarEx
         ' Update visible state of subform buttons
         If Not objForm Is Nothing Then
             ' Subforms get no record navigation and no child-row buttons.
-            If (IDataFormInterface(mobjForm).FormAttributes And WinFormAttributes.SubForm) <> 0 Then
+            If (IDataFormInterface(mobjForm).FormAttributes And CXFormAttributes.faListForm) <> 0 Then
                 Me.Buttons.Item(CType(mobjKeys.Item("First"), Integer)).Visible = False
                 Me.Buttons.Item(CType(mobjKeys.Item("Last"), Integer)).Visible = False
                 Me.Buttons.Item(CType(mobjKeys.Item("Next"), Integer)).Visible = False
@@ -70,7 +70,7 @@ Public Class ToolbarEx
                 Me.Buttons.Item(CType(mobjKeys.Item("DeleteRow"), Integer)).Visible = False
             Else
                 ' Update visible state of parentform buttons
-                If (IDataFormInterface(mobjForm).FormAttributes And WinFormAttributes.Subordinates) <> 0 Then
+                If (IDataFormInterface(mobjForm).FormAttributes And CXFormAttributes.faHasChildForms) <> 0 Then
                     Me.Buttons.Item(CType(mobjKeys.Item("AddRow"), Integer)).Visible = True
                     Me.Buttons.Item(CType(mobjKeys.Item("EditRow"), Integer)).Visible = True
                     Me.Buttons.Item(CType(mobjKeys.Item("DeleteRow"), Integer)).Visible = True
@@ -117,7 +117,7 @@ Public Class ToolbarEx
         Dim de As DictionaryEntry
         Dim objLayout As CXLayoutFile
 
-        mobjKeys = New CollectionEx
+        mobjKeys = New VelreLor.Common.UserInterface.CollectionEx
         mobjApp = objApp
         objLayout = mobjApp.GetLayout
         Me.ImageList = Me.imlToolbar
@@ -205,16 +205,16 @@ Public Class ToolbarEx
                         objForm.RefreshData(True)
                     End If
                 Case "First"
-                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.cxFirst, 0)
+                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.rnFirst, 0)
                     Me.UpdateNavigationStatus()
                 Case "Previous"
-                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.cxPrevious, 0)
+                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.rnPrev, 0)
                     Me.UpdateNavigationStatus()
                 Case "Next"
-                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.cxNext, 0)
+                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.rnNext, 0)
                     Me.UpdateNavigationStatus()
                 Case "Last"
-                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.cxLast, 0)
+                    IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.rnLast, 0)
                     Me.UpdateNavigationStatus()
                 Case "New"
                     IDataFormInterface(mobjForm).Insert()

@@ -23,10 +23,10 @@ Partial Class frmMain
     Friend WithEvents sbpMain As System.Windows.Forms.StatusBarPanel
     Friend WithEvents mnuFileQuit As System.Windows.Forms.MenuItem
     Friend WithEvents mnuMain As System.Windows.Forms.MainMenu
-    Friend WithEvents tbMain As VelreLor.Windows.ToolbarEx
+    Friend WithEvents tbMain As ToolbarEx
     Friend WithEvents mnuFileOpen As System.Windows.Forms.MenuItem
     Friend WithEvents imlSW As System.Windows.Forms.ImageList
-    Friend WithEvents tvSW As VelreLor.Windows.Forms.Switchboard
+    Friend WithEvents tvSW As Switchboard
     Friend WithEvents mnuFileNew As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
 
@@ -35,7 +35,7 @@ Partial Class frmMain
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.tbMain = New VelreLor.Windows.ToolbarEx()
+        Me.tbMain = New ToolbarEx()
         Me.imlToolbar = New System.Windows.Forms.ImageList(Me.components)
         Me.splMain = New System.Windows.Forms.Splitter()
         Me.mnuMain = New System.Windows.Forms.MainMenu()
@@ -47,7 +47,7 @@ Partial Class frmMain
         Me.mnuView = New System.Windows.Forms.MenuItem()
         Me.mnuWindow = New System.Windows.Forms.MenuItem()
         Me.mnuHelp = New System.Windows.Forms.MenuItem()
-        Me.tvSW = New VelreLor.Windows.Forms.Switchboard()
+        Me.tvSW = New Switchboard()
         Me.imlSW = New System.Windows.Forms.ImageList(Me.components)
         Me.sbMain = New System.Windows.Forms.StatusBar()
         Me.sbpMain = New System.Windows.Forms.StatusBarPanel()
