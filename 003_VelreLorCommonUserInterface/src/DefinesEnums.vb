@@ -66,4 +66,5 @@ Public Enum FieldControlCategoryEnum
     fcColorPick
     fcFontPick
     fcLabel
+    clcValueListBox = fcComboListEdit
 End Enum

@@ -199,15 +199,15 @@ Namespace WebControls
             html = "<SELECT Name=""" & strName & """ style=""WIDTH: 100%"">"
             ' Option values are the integer enum values that RaisePostBackEvent parses back with
             ' CInt. "=" is preselected to match the default operator.
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxBetweenAnd) & ">Between...And</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxEqual) & " Selected>=</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxGreaterThan) & ">&gt;</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxGreaterThanOrEqual) & ">&gt;=</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxLessThan) & ">&lt;</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxLessThenOrEqual) & ">&lt;=</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxNotBetweenAnd) & ">Not Between.And</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxLike) & ">Like</Option>"
-            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.cxNotLike) & ">Not Like</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.Between) & ">Between...And</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.Equal) & " Selected>=</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.GreaterThan) & ">&gt;</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.GreaterThanOrEqualTo) & ">&gt;=</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.LessThan) & ">&lt;</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.LessThanOrEqualTo) & ">&lt;=</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.NotBetween) & ">Not Between.And</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.LikeWise) & ">Like</Option>"
+            html &= "<Option Value=" & CInt(BusinessObject.Filters.ConditionOperator.NotContains) & ">Not Like</Option>"
             html &= "</SElECT>"
             Return html
         End Function
@@ -234,7 +234,7 @@ Namespace WebControls
                     objFilter = New BusinessObject.Filters.CXRangeFilter
                     objFilter.ColumnName = objField.FieldName
                     objFilter.DataType = objField.DataType
-                    objFilter.Operator = BusinessObject.Filters.ConditionOperator.cxEqual
+                    objFilter.Operator = BusinessObject.Filters.ConditionOperator.Equal
                     mobjFilters.Add(objFilter)
                 Next
             End If
