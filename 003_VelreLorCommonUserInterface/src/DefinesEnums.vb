@@ -66,6 +66,7 @@ Public Enum FieldControlCategoryEnum
     fcColorPick
     fcFontPick
     fcLabel
+    clcValueListBox = fcComboListEdit
 End Enum
 
 ''' <summary>
