@@ -68,3 +68,13 @@ Public Enum FieldControlCategoryEnum
     fcLabel
     clcValueListBox = fcComboListEdit
 End Enum
+
+''' <summary>
+''' Values of a layout toolbar button's Style (CXTButton.Style).
+''' </summary>
+Public Enum CXButtonStyle
+    cxNormal
+    cxLatch
+    cxRadioButton
+    cxSeparator
+End Enum
