@@ -66,4 +66,15 @@ Public Enum FieldControlCategoryEnum
     fcColorPick
     fcFontPick
     fcLabel
+    clcValueListBox = fcComboListEdit
+End Enum
+
+''' <summary>
+''' Values of a layout toolbar button's Style (CXTButton.Style).
+''' </summary>
+Public Enum CXButtonStyle
+    cxNormal
+    cxLatch
+    cxRadioButton
+    cxSeparator
 End Enum
