@@ -364,7 +364,8 @@ Partial Public Class frmSearch
         Dim objToolBarNew As ToolBarButton
         objToolBarNew = e.Button
         Dim objPanel As Panel
-        For Each toolButton As ToolBarButton In tbPages.Buttons
+        ' The loop walks a copy, since a click on "More Or..." adds a button to tbPages.
+        For Each toolButton As ToolBarButton In New ArrayList(tbPages.Buttons)
 
             If toolButton Is objToolBarNew Then
                 ' On the untagged "More Or..." button the Visible assignment throws, and the Catch

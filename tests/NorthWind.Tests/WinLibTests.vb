@@ -1,0 +1,197 @@
+Imports System.IO
+Imports VelreLor.Common.UserInterface
+Imports VelreLor.Common.BusinessObject.Filters
+Imports VelreLor.Windows.Forms
+Imports VelreLor.Windows.Forms.Search
+Imports VelreLor.Windows.Controls
+Imports VelreLor.Windows.Controls.DataGrid
+
+Public Class WinLibTests
+
+    ' The host side the forms and the grid talk to, over a small layout of the Product object.
+    Public Class TestApp
+        Implements IMainApp
+        Public Layout As New CXLayoutFile
+        Public Loaded As Object()
+        Public Sub New()
+            Const A As String = " AggregateFunctionType=""0"" FieldControl=""0"" FieldControlAlign=""0"" FieldDomainType=""0"" FieldReadOnly=""false"" Width=""60"" WordWrap=""false"" FieldCaptionControl=""0"""
+            Dim strCols As String = ""
+            For Each c As String() In {({"ProductID", "0", ""}), ({"CategoryID", "1", "Categories"}), ({"Added", "4", ""}), ({"Picture", "12", ""})}
+                strCols &= $"<{c(0)} dbName=""{c(0)}"" FieldCaption=""C_{c(0)}"" FieldControlCategory=""{c(1)}"" FieldDomainName=""{c(2)}"" DataType=""System.String""{A}/>"
+            Next
+            Dim strFile As String = Path.GetTempFileName
+            File.WriteAllText(strFile, "<NorthWind FontIsSet=""false""><CXConditions/><CXFormatStyles/><TButtons/><cObjects>" &
+                "<Product Name=""Product"" ColCaption=""C_Product"" DetailFormType=""0"" EvenColor=""0"" OddColor=""0"" GroupBoxVisible=""false"" ShowInSwitchboard=""true"" UIType=""0"" UseOddEvenColor=""false"" StartupMode=""0"" IncludeChild=""false"" IncludeGrandChild=""false"">" &
+                "<ColumnLists/><PKFields><ProductID/></PKFields><FKFields/><SortFields/><Groups/><Columns>" & strCols & "</Columns></Product></cObjects></NorthWind>")
+            Layout.LoadLayout(strFile)
+        End Sub
+        Public Function Categories() As DataSet
+            Dim ds As New DataSet
+            ds.Tables.Add("Category").Columns.Add("CategoryID", GetType(Integer))
+            ds.Tables(0).Columns.Add("CategoryName")
+            ds.Tables(0).Rows.Add(1, "Beverages")
+            ds.Tables(0).Rows.Add(2, "Condiments")
+            Return ds
+        End Function
+        Public ReadOnly Property ConnectString As String Implements IMainApp.ConnectString
+        Public ReadOnly Property ApplicationName As String = "WinLibTests" Implements IMainApp.ApplicationName
+        Public ReadOnly Property LookupObject As Object Implements IMainApp.LookupObject
+            Get
+                Return Me
+            End Get
+        End Property
+        Public Function LoadResIcon(ResName As String) As Icon Implements IMainApp.LoadResIcon
+            Return Nothing
+        End Function
+        Public Function LoadResBMP(ResName As String) As Image Implements IMainApp.LoadResBMP
+            Return Nothing
+        End Function
+        Public Function LoadResString(ResName As String) As String Implements IMainApp.LoadResString
+            Return "T:" & ResName
+        End Function
+        Public Function GetLayout() As CXLayoutFile Implements IMainApp.GetLayout
+            Return Layout
+        End Function
+        Public Function CreateObjectEx(ObjectName As String) As Object Implements IMainApp.CreateObjectEx
+            Return Nothing
+        End Function
+        Public Function LoadForm(ObjectName As String, param As Object, Optional lngPos As Long = 0, Optional ReqObject As ICloneable = Nothing, Optional GridCaller As CXWinFormBase = Nothing) As CXWinFormBase Implements IMainApp.LoadForm
+            Loaded = {ObjectName, param, GridCaller}
+            Return Nothing
+        End Function
+        Public Function CallPromptForm(ObjectName As String, BoundProperty As String, ReplaceProperty As String, ByRef vntReturn() As Object) As Boolean Implements IMainApp.CallPromptForm
+            vntReturn(0) = ObjectName & "." & BoundProperty
+            Return True
+        End Function
+    End Class
+
+    Private Class frmProduct
+        Inherits CXMdiChildForm
+        Public Overrides ReadOnly Property ObjectName As String = "Product"
+        Public ReadOnly Property Data As DataSet
+            Get
+                Return DataSource
+            End Get
+        End Property
+    End Class
+
+    Private Shared Function Products() As DataSet
+        Dim ds As New DataSet
+        Dim dt As DataTable = ds.Tables.Add("Product")
+        dt.Columns.Add("ProductID", GetType(Integer))
+        dt.Columns.Add("CategoryID", GetType(Integer))
+        dt.Columns.Add("Added", GetType(Date))
+        dt.Columns.Add("Picture", GetType(Byte()))
+        dt.Columns.Add("ProductName")
+        For i As Integer = 5 To 7
+            dt.Rows.Add(i, 1, Date.Today)
+        Next
+        ds.AcceptChanges()
+        Return ds
+    End Function
+
+    Private Shared Function NewForm() As frmProduct
+        Dim f As New frmProduct
+        f.Initialize(New TestApp, Products, 0, Nothing)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub NavigationStopsAtTheEnds()
+        Dim f As frmProduct = NewForm()
+        Assert.True(f.BOF)
+        f.Navigate(CXRecordNavigation.rnLast)
+        f.Navigate(CXRecordNavigation.rnNext)
+        Assert.True(f.EOF)
+        f.Navigate(CXRecordNavigation.rnPrev)
+        Assert.False(f.EOF Or f.BOF)
+        f.Navigate(CXRecordNavigation.rnPosition, 9)
+        f.Navigate(CXRecordNavigation.rnPrev)
+        Assert.True(f.BOF)
+    End Sub
+
+    <Fact>
+    Public Sub EditingMarksDirtyAndCancelRestores()
+        Dim f As frmProduct = NewForm()
+        Assert.False(f.Editable)
+        f.Editable = True
+        f.Data.Tables(0).Rows(0)("CategoryID") = 2
+        Assert.True(f.IsDirty)
+        f.CancelChanges()
+        Assert.False(f.IsDirty)
+        Assert.Equal(1, f.Data.Tables(0).Rows(0)("CategoryID"))
+    End Sub
+
+    <Fact>
+    Public Sub SearchBuildsFiltersFromItsRowsAndOrPages()
+        Dim f As New frmSearch
+        f.Initialize(New TestApp, "Product", New CXFilters)
+        f.Show()
+        Dim pnl As Control = f.Controls("pnlMain")
+        pnl.Controls(0).Controls(2).Text = "7"
+        Dim cbo As ComboBox = CType(pnl.Controls(1).Controls(2), ComboBox)
+        Assert.Equal("Condiments", cbo.GetItemText(cbo.Items(1)))
+        cbo.SelectedIndex = 1
+        CType(pnl.Controls(1).Controls(1), ComboBox).SelectedIndex = ConditionOperator.NotEqual
+        Dim tb As ToolBar = CType(f.Controls("tbPages"), ToolBar)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tb, {New ToolBarButtonClickEventArgs(tb.Buttons(1))})
+        CType(f.Controls("cmdOK"), Button).PerformClick()
+
+        Dim objFilters As CXFilters = f.GetFilters
+        Assert.Equal(2, objFilters.Count)
+        Dim objFirst As CXFilters = objFilters(0)
+        Assert.Equal("7", CType(objFirst(0), CXRangeFilter).Value1)
+        Assert.Equal("2", CType(objFirst(1), CXRangeFilter).Value1)
+        Assert.Equal(ConditionOperator.NotEqual, CType(objFirst(1), CXRangeFilter).Operator)
+        Assert.Equal(1, CType(objFilters(1), CXFilters).Index)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GridFormatsItsColumnsFromTheLayout()
+        Dim f As frmProduct = NewForm()
+        Dim g As New VelreLor.Windows.Controls.DataGrid.DataGrid
+        f.Controls.Add(g)
+        g.Initialize(New TestApp)
+        g.DataSource = f.Data.Tables(0).DefaultView
+        g.FormatGrid()
+
+        Dim cols As GridColumnStylesCollection = g.TableStyles("Product").GridColumnStyles
+        Assert.IsType(Of DataGridTextBoxColumn)(cols("ProductID"))
+        Assert.IsType(Of DataGridComboBoxColumn)(cols("CategoryID"))
+        Assert.IsType(Of DataGridDateTimePickerColumn)(cols("Added"))
+        Assert.IsType(Of DataGridImageColumn)(cols("Picture"))
+        Assert.Equal("T:C_CategoryID", cols("CategoryID").HeaderText)
+    End Sub
+
+    <Fact>
+    Public Sub GridOpensAndDeletesTheRowFound()
+        Dim f As frmProduct = NewForm()
+        Dim app As New TestApp
+        Dim g As New VelreLor.Windows.Controls.DataGrid.DataGrid
+        f.Controls.Add(g)
+        g.Initialize(app)
+        g.DataSource = f.Data.Tables(0).DefaultView
+        f.Show()
+        g.FindGridRow("ProductID", 6)
+        g.LoadObjectForm()
+        Assert.Equal({"Product", "<ROOT><ProductID>6</ProductID></ROOT>", f}, app.Loaded)
+        g.Delete()
+        Assert.Equal(DataRowState.Deleted, f.Data.Tables(0).Rows(1).RowState)
+        f.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub PromptPutsThePickedValueIntoTheRecord()
+        Dim f As frmProduct = NewForm()
+        Dim p As New CXPromptForm
+        f.Controls.Add(p)
+        p.DataBindings.Add("Text", f.Data.Tables(0).DefaultView(0), "ProductName")
+        p.Init(New TestApp, "Customer", "CustomerID", "CompanyName")
+        f.Show()
+        CType(p.Controls(1), Button).PerformClick()
+        Assert.Equal("Customer.CustomerID", f.Data.Tables(0).Rows(0)("ProductName"))
+        f.Hide()
+    End Sub
+
+End Class
