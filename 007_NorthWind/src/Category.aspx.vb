@@ -121,15 +121,15 @@ Public Class CategoryForm
 
 	Public Overrides ReadOnly Property Proxy() As IMainProxy
 		Get
-			Dim objProxy As VelreLor.ASPNet.WebForm.CXMainProxy
+			Dim objProxy As CXMainProxy
 			' One proxy is kept in the application cache and shared by all requests. It is built
 			' from the site's physical path the first time it is needed.
-			objProxy = CType(Me.Cache("MainProxy"), VelreLor.ASPNet.WebForm.CXMainProxy)
+			objProxy = CType(Me.Cache("MainProxy"), CXMainProxy)
 			If objProxy Is Nothing Then
-				Me.Cache("MainProxy") = New VelreLor.ASPNet.WebForm.CXMainProxy(MapPath(""))
+				Me.Cache("MainProxy") = New CXMainProxy(MapPath(""))
 				' The proxy is read back from the cache so that the returned object is the cached
 				' one.
-				objProxy = CType(Me.Cache("MainProxy"), VelreLor.ASPNet.WebForm.CXMainProxy)
+				objProxy = CType(Me.Cache("MainProxy"), CXMainProxy)
 			End If
 			Return objProxy
 		End Get

@@ -125,7 +125,7 @@ Public Class CustomerForm
                 ' ViewState, compared as a string.
                 .ColumnName = "CustomerID"
                 .DataType = "System.String"
-                .Operator = ConditionOperator.EqualsTo
+                .Operator = ConditionOperator.Equal
                 .Value1 = ViewState("CustomerID")
             End With
             .Filters.Add(objFilterPK)
@@ -222,9 +222,9 @@ Public Class CustomerForm
         End Try
 
         If bInsert Then
-            objRoot.SetAttribute("UpdateType", VelreLor.XMLUpdateType.xupInsert)
+            objRoot.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            objRoot.SetAttribute("UpdateType", VelreLor.XMLUpdateType.xupUpdate)
+            objRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         ' An empty box, including one loaded from a null column, is still sent as val="" rather

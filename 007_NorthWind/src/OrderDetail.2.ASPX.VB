@@ -102,7 +102,7 @@ Public Class OrderDetail
 			End If
 			
 			' Set page to search mode
-			If o.StartupMode = CXStartupMode.csmSearch Then
+			If o.StartupMode = CXStartupMode.spmSearch Then
 				' Clear object persistence
 				InitRequestObject()
                    SearchMode = True
@@ -123,21 +123,21 @@ Public Class OrderDetail
 	
 	Private Sub dgOrderDetail_UpdateCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles dgOrderDetail.UpdateCommand
 		Dim xDoc As New System.Xml.XmlDocument
-		Dim xRoot As Xml.XmlElement
-		Dim xElem As Xml.XmlElement
+		Dim xRoot As System.Xml.XmlElement
+		Dim xElem As System.Xml.XmlElement
 
 
-		xRoot = CType(xDoc.AppendChild(xDoc.CreateElement("root")), Xml.XmlElement)
-           xRoot.SetAttribute("UpdateType", UpdateType.utEdit)
-           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("Discount")), Xml.XmlElement)
+		xRoot = CType(xDoc.AppendChild(xDoc.CreateElement("root")), System.Xml.XmlElement)
+           xRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
+           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("Discount")), System.Xml.XmlElement)
            xElem.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___DiscountE"), TextBox).Text)
-           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("OrderID")), Xml.XmlElement)
+           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("OrderID")), System.Xml.XmlElement)
            xElem.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___OrderIDE"), TextBox).Text)
-           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("ProductID")), Xml.XmlElement)
+           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("ProductID")), System.Xml.XmlElement)
            xElem.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___ProductIDE"), DropDownListEx).SelectedValue)
-           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("Quantity")), Xml.XmlElement)
+           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("Quantity")), System.Xml.XmlElement)
            xElem.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___QuantityE"), TextBox).Text)
-           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("UnitPrice")), Xml.XmlElement)
+           xElem = CType(xRoot.AppendChild(xDoc.CreateElement("UnitPrice")), System.Xml.XmlElement)
            xElem.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___UnitPriceE"), TextBox).Text)
 
 		
@@ -172,11 +172,11 @@ Public Class OrderDetail
 	
 	Private Sub dgOrderDetail_DeleteCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles dgOrderDetail.DeleteCommand
 		Dim xDoc As New System.Xml.XmlDocument
-		Dim xRoot As Xml.XmlElement
-		Dim xElem As Xml.XmlElement
+		Dim xRoot As System.Xml.XmlElement
+		Dim xElem As System.Xml.XmlElement
 
-		xRoot = CType(xDoc.AppendChild(xDoc.CreateElement("root")), Xml.XmlElement)
-           xRoot.SetAttribute("UpdateType", UpdateType.utDelete)
+		xRoot = CType(xDoc.AppendChild(xDoc.CreateElement("root")), System.Xml.XmlElement)
+           xRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
            ' Setting old Key for each Field
            xElem = CType(xRoot.AppendChild(xDoc.CreateElement("OLD___ProductID")), System.Xml.XmlElement)

@@ -118,7 +118,7 @@ Public Class OrderDetailForm
 
     Public Overrides ReadOnly Property Proxy() As VelreLor.Common.UserInterface.IMainProxy
         Get
-            Dim theProxy As VelreLor.ASPNet.CXMainProxy
+            Dim theProxy As CXMainProxy
             ' The proxy lives in the application Cache, so all users and requests share one
             ' instance. It is built again whenever the cache no longer holds it.
             theProxy = CType(Me.Cache.Item("MainProxy"), CXMainProxy)
@@ -143,7 +143,7 @@ Public Class OrderDetailForm
         objFilter = New CXRangeFilter
         objFilter.ColumnName = "ProductID"
         objFilter.DataType = "System.Int32"
-        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.EqualsTo
+        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equal
         objFilter.Value1 = ViewState("ProductID")
 
         mobjReq.Filters.Add(objFilter)
@@ -151,7 +151,7 @@ Public Class OrderDetailForm
         objFilter = New CXRangeFilter
         objFilter.ColumnName = "OrderID"
         objFilter.DataType = "System.Int32"
-        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.EqualsTo
+        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equal
         objFilter.Value1 = ViewState("OrderID")
 
         mobjReq.Filters.Add(objFilter)
@@ -219,9 +219,9 @@ Public Class OrderDetailForm
         If bInsert Then
             ' Under implicit conversion, SetAttribute receives the enum's underlying number as its
             ' string value.
-            elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Insert)
+            elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+            elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         ' The document sent has this shape: <root UpdateType="n"><Discount
@@ -263,7 +263,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
         'Save OrderDetailSN data
         elmFieldX = elmRoot.AppendChild(x.CreateElement("SerialNumber"))
@@ -322,7 +322,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Delete)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
         'originals 
         elmFieldXOld = elmRoot.AppendChild(x.CreateElement("OLD___SerialNumber"))
@@ -362,7 +362,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
         'Save OrderDetailColor data
         elmFieldX = elmRoot.AppendChild(x.CreateElement("Color"))
@@ -421,7 +421,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Delete)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
         'originals 
         elmFieldXOld = elmRoot.AppendChild(x.CreateElement("OLD___LineID"))

@@ -102,7 +102,7 @@ Public Class OrderDetailSN
             End If
 
 
-            If objClass.StartupMode = CXStartupMode.cxSearch Then
+            If objClass.StartupMode = CXStartupMode.spmSearch Then
                 'Initialize the Request Object: Filters can be used to restrict the query
                 InitRequestObject()
                 SearchMode = True
@@ -130,7 +130,7 @@ Public Class OrderDetailSN
 
         'Create the update xml  
         objRoot = CType(objDoc.AppendChild(objDoc.CreateElement("root")), System.Xml.XmlElement)
-        objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxUpdate, String))
+        objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuUpdate, String))
 
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("SerialNumber")), System.Xml.XmlElement)
         ' The new values come from the edit-template text boxes, whose IDs end in "E".
@@ -179,7 +179,7 @@ Public Class OrderDetailSN
 
         'Create the update xml  
         objRoot = CType(objDoc.AppendChild(objDoc.CreateElement("root")), System.Xml.XmlElement)
-        objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxDelete, String))
+        objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuDelete, String))
 
         ' Delete sends only the OLD___ keys, read from the item-template text boxes whose IDs end
         ' in "___".

@@ -103,7 +103,7 @@ Public Class OrderDetailSNForm
         With objFilter
             .ColumnName = "SerialNumber"
             .DataType = "System.String"
-            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equals
+            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equal
             .Value1 = CType(ViewState("SerialNumber"), String)
             mobjReq.Filters.Add(objFilter)
         End With
@@ -114,7 +114,7 @@ Public Class OrderDetailSNForm
             ' The filter carries the column's type name. The string from ViewState is compared as
             ' an Int32.
             .DataType = "System.Int32"
-            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equals
+            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equal
             .Value1 = CType(ViewState("ProductID"), String)
             mobjReq.Filters.Add(objFilter)
         End With
@@ -123,7 +123,7 @@ Public Class OrderDetailSNForm
         With objFilter
             .ColumnName = "OrderID"
             .DataType = "System.Int32"
-            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equals
+            .Operator = Common.BusinessObject.Filters.ConditionOperator.Equal
             .Value1 = CType(ViewState("OrderID"), String)
             mobjReq.Filters.Add(objFilter)
         End With
@@ -161,9 +161,9 @@ Public Class OrderDetailSNForm
         End Try
         If blnInsert Then
             ' The attribute holds the enum's numeric value as text, not its name.
-            objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxInsert, String))
+            objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuInsert, String))
         Else
-            objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxUpdate, String))
+            objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuUpdate, String))
         End If
 
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("SerialNumber")), System.Xml.XmlElement)

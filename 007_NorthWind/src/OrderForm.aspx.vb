@@ -207,9 +207,9 @@ Public Class OrderForm
             bInsert = False
         End Try
         If bInsert Then
-            objRoot.SetAttribute("UpdateType", CXRequestType.Inserting)
+            objRoot.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            objRoot.SetAttribute("UpdateType", CXRequestType.Editing)
+            objRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("EmployeeID"))
@@ -264,7 +264,7 @@ Public Class OrderForm
         Dim objRoot, objNode As XmlElement
 
         objRoot = objXMLDoc.AppendChild(objXMLDoc.CreateElement("root"))
-        objRoot.SetAttribute("UpdateType", CXRequestType.Editing)
+        objRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("Discount"))
         objNode.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___DiscountE"), TextBox).Text)
@@ -320,7 +320,7 @@ Public Class OrderForm
         Dim objRoot, objNode As XmlElement
 
         objRoot = objXMLDoc.AppendChild(objXMLDoc.CreateElement("root"))
-        objRoot.SetAttribute("UpdateType", CXRequestType.Deleting)
+        objRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("OLD___ProductID"))
         ' Delete reads the keys from the row's own controls, since no edit row or stored keys are

@@ -112,9 +112,9 @@ Public Class Supplier
                 Header.ImageURL = ""
             End If
 
-            ' Read-only startup opens the search panel without loading any rows. Otherwise the
+            ' Search startup opens the search panel without loading any rows. Otherwise the
             ' grid is filled at once.
-            If myLayout.StartupMode = CXStartupMode.ModeReadOnly Then
+            If myLayout.StartupMode = CXStartupMode.spmSearch Then
                 InitRequestObject()
                 SearchMode = True
             Else

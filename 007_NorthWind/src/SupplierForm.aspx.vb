@@ -112,7 +112,7 @@ Public Class SupplierForm
         Dim pobjRange As New VelreLor.Common.BusinessObject.Filters.CXRangeFilter
         pobjRange.ColumnName = "SupplierID"
         pobjRange.DataType = "System.Int32"
-        pobjRange.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equality
+        pobjRange.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equal
         ' The id is passed as text, and DataType makes the filter compare it as Int32.
         pobjRange.Value1 = CType(Me.ViewState("SupplierID"), String)
 
@@ -139,9 +139,9 @@ Public Class SupplierForm
     End Function
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim pxmlDoc As New Xml.XmlDocument
-        Dim pxmlEle As Xml.XmlElement
-        Dim pxmlInner As Xml.XmlElement
+        Dim pxmlDoc As New System.Xml.XmlDocument
+        Dim pxmlEle As System.Xml.XmlElement
+        Dim pxmlInner As System.Xml.XmlElement
 
         ' Each child is named after its column and holds the entry in a "val" attribute.
         pxmlEle = pxmlDoc.AppendChild(pxmlDoc.CreateElement("root"))

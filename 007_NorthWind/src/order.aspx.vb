@@ -121,7 +121,7 @@ Public Class Order
                 Header.ImageURL = ""
             End If
             'bind cxsearch xml with CXFilters Object from StartUp Object Definition
-            If objObjectLay.StartupMode = CXStartupMode.umShowSearch Then
+            If objObjectLay.StartupMode = CXStartupMode.spmSearch Then
                 InitRequestObject()
                 SearchMode = True
             Else
@@ -150,7 +150,7 @@ Public Class Order
         ' The row is sent as <root UpdateType=n><Field val=.../>...</root>. The type is written as
         ' the enum's number, not its name.
         xNode = CType(X.AppendChild(X.CreateElement("root")), XmlElement)
-        xNode.SetAttribute("UpdateType", CType(UpdateType.utUpdate, String))
+        xNode.SetAttribute("UpdateType", CType(CXUpdateType.cxuUpdate, String))
         xChild = CType(xNode.AppendChild(X.CreateElement("EmployeeID")), XmlElement)
         xChild.SetAttribute("val", CType(CType(e.Item.FindControl("Order___EmployeeIDE"), DropdownListEx).SelectedValue, String))
         xChild = CType(xNode.AppendChild(X.CreateElement("OrderDate")), XmlElement)
@@ -222,7 +222,7 @@ Public Class Order
         Dim xChild As XmlElement
 
         xNode = CType(X.AppendChild(X.CreateElement("root")), XmlElement)
-        xNode.SetAttribute("UpdateType", CType(UpdateType.utDelete, String))
+        xNode.SetAttribute("UpdateType", CType(CXUpdateType.cxuDelete, String))
         ' A delete sends only the key, read from the row's hidden OrderID box.
         xChild = CType(xNode.AppendChild(X.CreateElement("OLD___OrderID")), XmlElement)
         xChild.SetAttribute("val", CType(e.Item.FindControl("Order___OrderID___"), TextBox).Text)
