@@ -22,7 +22,7 @@ Imports System.Xml
 Public Class CategoryForm
 	Inherits VelreLor.ASPNet.WebForm.CXWebFormBase
 
-	Protected WithEvents Header As SiteHeader
+	Protected Header As SiteHeader
 	Protected WithEvents Category___CategoryIDX As System.Web.UI.WebControls.Label
 	Protected WithEvents Category___DescriptionX As System.Web.UI.WebControls.TextBox
 	Protected WithEvents Category___CategoryNameX As System.Web.UI.WebControls.TextBox
@@ -178,6 +178,7 @@ Public Class CategoryForm
 		dgProduct.AllowPaging = False
 		'Format datagrid
 		CXGridFormatter.FormatGrid(dgProduct, "Product", Proxy, "Product_Category")
+		mobjDS.Tables("Product").DefaultView.Sort = CType(ViewState("_dgProduct_SortExpression"), String)
 		dgProduct.DataSource = mobjDS.Tables("Product").DefaultView
 		dgProduct.DataBind()
 
@@ -291,8 +292,9 @@ Public Class CategoryForm
 		objElement.SetAttribute("val", Me.ViewState("ProductID"))
 
 		'Save to the database
-		InitRequestObject()
-		mobjReq.Save(objXml.InnerXml)
+		Dim objReq As IRequestObject = Proxy.CreateObjectEx("Product")
+		objReq.ConnectString = Proxy.ConnectString
+		objReq.Save(objXml.InnerXml)
 
 		' The edit index is reset before rebinding so that the grid leaves edit mode after saving.
 		dgProduct.EditItemIndex = -1
@@ -374,8 +376,9 @@ Public Class CategoryForm
 		objElement.SetAttribute("val", CType(e.Item.FindControl("Product___ProductID___"), System.Web.UI.WebControls.TextBox).Text)
 
 		' Inititialize Request Class
-		InitRequestObject()
-		mobjReq.Save(objXml.InnerXml)
+		Dim objReq As IRequestObject = Proxy.CreateObjectEx("Product")
+		objReq.ConnectString = Proxy.ConnectString
+		objReq.Save(objXml.InnerXml)
 
 		' The deleted row may be the one in edit mode, so edit mode is cleared before rebinding.
 		dgProduct.EditItemIndex = -1

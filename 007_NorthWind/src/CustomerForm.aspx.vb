@@ -10,7 +10,7 @@ Public Class CustomerForm
 #Region " Web Form Designer Generated Code "
 
     Protected WithEvents btnSave As System.Web.UI.WebControls.Button
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents Customer___AddressX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Customer___CityX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Customer___CompanyNameX As System.Web.UI.WebControls.TextBox

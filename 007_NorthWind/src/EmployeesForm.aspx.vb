@@ -30,7 +30,7 @@ Public Class EmployeesForm
 
     Protected WithEvents Employees___EmployeeIDX As System.Web.UI.WebControls.Label
     Protected WithEvents Employees___LastNameX As System.Web.UI.WebControls.TextBox
-    Protected WithEvents Header As Global.NorthWind.SiteHeader
+    Protected Header As Global.NorthWind.SiteHeader
     Protected WithEvents Employees___FirstNameX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Employees___TitleX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Employees___TitleOfCourtesyX As System.Web.UI.WebControls.TextBox

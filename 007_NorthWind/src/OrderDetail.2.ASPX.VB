@@ -159,7 +159,7 @@ Public Class OrderDetail
            dgOrderDetail.EditItemIndex = e.Item.ItemIndex
            BindData()
 
-           Dim Row As DataRowView = CType(dgOrderDetail.DataSource, DataView).Item(dgOrderDetail.EditItemIndex)
+           Dim Row As DataRowView = CType(dgOrderDetail.DataSource, DataView).Item(dgOrderDetail.EditItemIndex + IIf(dgOrderDetail.AllowPaging, dgOrderDetail.CurrentPageIndex * dgOrderDetail.PageSize, 0))
            ViewState("ProductID") = Row("ProductID")
            ViewState("OrderID") = Row("OrderID")
        End Sub
@@ -220,7 +220,7 @@ Public Class OrderDetail
 	Protected WithEvents PageTool As PageTools
 	Protected WithEvents PageTitle As System.Web.UI.WebControls.Literal
 	Protected WithEvents cxsSearch As VelreLor.ASPNet.WebControls.CXSearch
-	Protected WithEvents Header As SiteHeader
+	Protected Header As SiteHeader
 	Protected WithEvents dgOrderDetail As System.Web.UI.WebControls.DataGrid
 	
 End Class

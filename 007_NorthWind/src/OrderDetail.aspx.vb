@@ -19,7 +19,7 @@ Public Class OrderDetailForm
     Protected WithEvents OrderDetail___QuantityX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents OrderDetail___UnitPriceX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents dgOrderDetailSN As Global.System.Web.UI.WebControls.DataGrid
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
 
 #Region " Web Form Designer Generated Code "
 
@@ -183,12 +183,14 @@ Public Class OrderDetailForm
         ' Paging is turned off so every detail row is bound. Then e.Item.ItemIndex matches the row
         ' position in the DefaultView.
         CXGridFormatter.FormatGrid(dgOrderDetailSN, "OrderDetailSN", Proxy, "OrderDetailSN_OrderDetail")
+        mobjDS.Tables("OrderDetailSN").DefaultView.Sort = CType(ViewState("_dgOrderDetailSN_SortExpression"), String)
         dgOrderDetailSN.DataSource = mobjDS.Tables("OrderDetailSN").DefaultView
         dgOrderDetailSN.DataBind()
 
         'dgOrderDetailColor 
         dgOrderDetailColor.AllowPaging = False
         CXGridFormatter.FormatGrid(dgOrderDetailColor, "OrderDetailColor", Proxy, "OrderDetailColor_OrderDetail")
+        mobjDS.Tables("OrderDetailColor").DefaultView.Sort = CType(ViewState("_dgOrderDetailColor_SortExpression"), String)
         dgOrderDetailColor.DataSource = mobjDS.Tables("OrderDetailColor").DefaultView
         dgOrderDetailColor.DataBind()
 
@@ -284,9 +286,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", ViewState("OrderID"))
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailSN")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         ' Resetting the edit index before rebinding takes the grid out of edit mode and shows the
         ' saved values.
@@ -335,9 +338,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", CType(e.Item.FindControl("OrderDetailSN___OrderID___"), TextBox).Text)
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailSN")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         ' A delete may come while another row is in edit mode. Clearing the index stops it
         ' pointing at a shifted row.
@@ -386,9 +390,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", ViewState("OrderID"))
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailColor")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         dgOrderDetailColor.EditItemIndex = -1
         BindData()
@@ -432,9 +437,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", CType(e.Item.FindControl("OrderDetailColor___OrderID___"), TextBox).Text)
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailColor")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         dgOrderDetailColor.EditItemIndex = -1
         BindData()

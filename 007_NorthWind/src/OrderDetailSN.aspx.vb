@@ -12,7 +12,7 @@ Public Class OrderDetailSN
     Protected WithEvents PageTool As Global.NorthWind.PageTools
     Protected WithEvents PageTitle As Global.System.Web.UI.WebControls.Literal
     Protected WithEvents cxsSearch As Global.VelreLor.ASPNet.WebControls.CXSearch
-    Protected WithEvents Header As Global.NorthWind.SiteHeader
+    Protected Header As Global.NorthWind.SiteHeader
     Protected WithEvents dgOrderDetailSN As Global.System.Web.UI.WebControls.DataGrid
 
     'This call is required by the Web Form Designer.
@@ -159,7 +159,7 @@ Public Class OrderDetailSN
         ' The grid is rebound first so that DataSource holds the current view to read the row
         ' from.
         BindData()
-        Dim objRowView As System.Data.DataRowView = CType(dgOrderDetailSN.DataSource, System.Data.DataView).Item(dgOrderDetailSN.EditItemIndex)
+        Dim objRowView As System.Data.DataRowView = CType(dgOrderDetailSN.DataSource, System.Data.DataView).Item(dgOrderDetailSN.EditItemIndex + IIf(dgOrderDetailSN.AllowPaging, dgOrderDetailSN.CurrentPageIndex * dgOrderDetailSN.PageSize, 0))
         ' These are the row's key values before editing. UpdateCommand sends them as the OLD___
         ' values.
         ViewState("SerialNumber") = objRowView.Item("SerialNumber")

@@ -7,7 +7,7 @@ Public Class OrderDetailSNForm
     Inherits VelreLor.ASPNet.WebForm.CXWebFormBase
 #Region " Web Form Designer Generated Code "
 
-    Protected WithEvents Header As Global.NorthWind.SiteHeader
+    Protected Header As Global.NorthWind.SiteHeader
     Protected WithEvents OrderDetailSN___SerialNumberX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents OrderDetailSN___OrderIDX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents btnSave As Global.System.Web.UI.WebControls.Button

@@ -22,7 +22,7 @@ Public Class OrderForm
     Protected WithEvents Order___ShipNameX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Order___ShipViaX As VelreLor.ASPNet.WebControls.DropdownListEx
     Protected WithEvents tabGrid As VelreLor.ASPNet.WebControls.CXTabControl
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents Order___ShipRegionX As System.Web.UI.WebControls.Label
     Protected WithEvents btnSave As System.Web.UI.WebControls.Button
     Protected WithEvents Order___OrderIDX As System.Web.UI.WebControls.Label
@@ -186,6 +186,7 @@ Public Class OrderForm
         Call CXGridFormatter.FormatGrid(dgOrderDetail, "OrderDetail", Proxy, "OrderDetail_Order")
 
         ' The edit handler casts DataSource back to DataView, so this must stay a DataView.
+        mobjDS.Tables("OrderDetail").DefaultView.Sort = CType(ViewState("_dgOrderDetail_SortExpression"), String)
         dgOrderDetail.DataSource = mobjDS.Tables("OrderDetail").DefaultView
         dgOrderDetail.DataBind()
     End Function
@@ -290,9 +291,10 @@ Public Class OrderForm
         objNode.SetAttribute("val", CStr(ViewState("OrderID")))
 
         ' Initialize RequestObject
-        Me.InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetail")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(objXMLDoc.InnerXml)
+        objReq.Save(objXMLDoc.InnerXml)
         ' Leaves edit mode and rebinds so the grid shows the saved values.
         dgOrderDetail.EditItemIndex = -1
         BindData()
@@ -331,9 +333,10 @@ Public Class OrderForm
         objNode.SetAttribute("val", CType(e.Item.FindControl("OrderDetail___OrderID___"), TextBox).Text)
 
         ' Initialize RequestObject
-        Me.InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetail")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(objXMLDoc.InnerXml)
+        objReq.Save(objXMLDoc.InnerXml)
         ' Clears any open edit row, since its index may no longer point at the same item after the
         ' delete.
         dgOrderDetail.EditItemIndex = -1

@@ -5,7 +5,7 @@ Imports VelreLor.Common.BusinessObject.Filters
 Public Class ShipperForm
     Inherits VelreLor.ASPNet.WebForm.CXWebFormBase
 
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents Shipper___PhoneX As System.Web.UI.WebControls.TextBox
     Protected WithEvents btnSave As System.Web.UI.WebControls.Button
     Protected WithEvents Shipper___CompanyNameX As System.Web.UI.WebControls.TextBox

@@ -13,7 +13,7 @@ Public Class Supplier
 
     Protected WithEvents PageTitle As System.Web.UI.WebControls.Literal
     Protected WithEvents cxsSearch As VelreLor.ASPNet.WebControls.CXSearch
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents dgSupplier As System.Web.UI.WebControls.DataGrid
     Protected WithEvents PageTool As PageTools
 

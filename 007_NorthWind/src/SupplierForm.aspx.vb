@@ -10,7 +10,7 @@ Imports VelreLor.ASPNet.WebForm
 Public Class SupplierForm
     Inherits VelreLor.ASPNet.WebForm.CXWebFormBase
 
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents btnSave As System.Web.UI.WebControls.Button
     Protected WithEvents Supplier___AddressX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Supplier___CityX As System.Web.UI.WebControls.TextBox

@@ -73,7 +73,7 @@ Public Class Order
 
     End Function
 
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents PageTool As PageTools
     Protected WithEvents cxsSearch As CXSearch
 
@@ -199,7 +199,7 @@ Public Class Order
         dgOrder.EditItemIndex = e.Item.ItemIndex
         BindData()
 
-        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex)
+        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex + IIf(dgOrder.AllowPaging, dgOrder.CurrentPageIndex * dgOrder.PageSize, 0))
 
         ' The key is kept in ViewState so the update postback can find it.
         ViewState("OrderID") = rowView("OrderID")

@@ -20,12 +20,21 @@ Namespace WebControls
             objListItem = MyBase.Items.FindByValue(SelectedValue)
             ' A value with no matching item leaves the list's own selection unchanged.
             If Not objListItem Is Nothing Then
+                MyBase.ClearSelection()
                 objListItem.Selected = True
             End If
 
             'Calls the base render to finish rendering
             MyBase.Render(writer)
         End Sub
+
+        ''' <summary>
+        ''' The choice posted back becomes the SelectedValue that the page reads.
+        ''' </summary>
+        Protected Overrides Function LoadPostData(ByVal postDataKey As String, ByVal postCollection As System.Collections.Specialized.NameValueCollection) As Boolean
+            SelectedValue = postCollection(postDataKey)
+            Return MyBase.LoadPostData(postDataKey, postCollection)
+        End Function
 
         <Category("Appearance"), _
          Bindable(True), _

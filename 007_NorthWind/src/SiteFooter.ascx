@@ -1,0 +1,2 @@
+<%@ Control Inherits="NorthWind.SiteFooter" AutoEventWireup="false" %>
+<hr /><div class="Footer">NorthWind</div>
