@@ -34,7 +34,7 @@ Public Class CollectionEx
         End Get
     End Property
 
-    Public Overridable ReadOnly Property Item(ByVal key As String) As Object
+    Default Public Overridable ReadOnly Property Item(ByVal key As String) As Object
         Get
             Dim intIndex As Integer
             ' A missing key reads as Nothing, which converts to 0 and gives index -1, so
@@ -44,7 +44,7 @@ Public Class CollectionEx
         End Get
     End Property
 
-    Public Overridable ReadOnly Property Item(ByVal Index As Integer) As Object
+    Default Public Overridable ReadOnly Property Item(ByVal Index As Integer) As Object
         Get
             Return mobjList(Index)
         End Get
