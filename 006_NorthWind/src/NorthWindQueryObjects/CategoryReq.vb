@@ -42,7 +42,7 @@ Public Class CategoryReq
     Private mblnIncludeGrandChildren As Boolean = False
     Private mobjFilters As CXFilters
 
-    Public Property Filters() As CXFilters Implements ICXRequest.Filters
+    Public Property Filters() As CXFilters Implements IRequestObject.Filters
         Get
             Filters = mobjFilters
         End Get
@@ -110,7 +110,7 @@ Public Class CategoryReq
     ''' tables and links them with named relations. Load and DBRowsToObject look up these table and
     ''' relation names.
     ''' </summary>
-    Public Function LoadDataSet() As DataSet Implements ICXRequest.LoadDataSet
+    Public Function LoadDataSet() As DataSet Implements IRequestObject.LoadDataSet
         Dim da As New OleDbDataAdapter()
         Dim cn As New OleDbConnection(ConnectString)
         Dim cmd As New OleDbCommand
@@ -257,7 +257,7 @@ Public Class CategoryReq
     ''' The reader owns the open connection because of CloseConnection, so the caller must close the
     ''' reader. If anything fails before the reader is returned, the connection is closed here.
     ''' </summary>
-    Public Function LoadDataReader() As OleDbDataReader Implements ICXRequest.LoadDataReader
+    Public Function LoadDataReader() As OleDbDataReader
         Dim cn As New OleDbConnection(ConnectString)
         Dim cmd As New OleDbCommand
         Dim strSQL As String
@@ -308,7 +308,7 @@ Public Class CategoryReq
     ''' any exception. trans is still Nothing if Open or BeginTransaction fails, which is why it is
     ''' tested before Rollback.
     ''' </summary>
-    Public Sub Save(ByVal strXML As String)
+    Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
         Dim cn As New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
         Try
@@ -354,7 +354,7 @@ Public Class CategoryReq
     ''' Category rows are written before Product rows. Rows that are Unchanged or Detached match no
     ''' Case and are skipped.
     ''' </summary>
-    Public Sub Save(ByVal obj As DataSet)
+    Public Sub Save(ByVal obj As DataSet) Implements IRequestObject.Save
         Dim cn As New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
         Dim row As DataRow

@@ -62,7 +62,7 @@ Public Class CustomerReq
     End Enum
     '----- ShowedFields property
 
-    Public Property Filters() As CXFilters
+    Public Property Filters() As CXFilters Implements IRequestObject.Filters
         Get
             Return mobjFilters
         End Get
@@ -120,7 +120,7 @@ Public Class CustomerReq
 
     '--------------------------- Members -------------------------------
     '----- Return a System.Data.DataSet that contains the data for a given request
-    Public Function LoadDataSet() As System.Data.DataSet
+    Public Function LoadDataSet() As System.Data.DataSet Implements IRequestObject.LoadDataSet
 
 
         ' The table name "Customer" is what Load and Save(DataSet) look up, so renaming it breaks
@@ -246,7 +246,7 @@ Public Class CustomerReq
     ''' All writes share one ReadCommitted transaction, which commits on success and rolls back on
     ''' any error. trans stays Nothing if Open or BeginTransaction fails, hence the check.
     ''' </summary>
-    Public Sub Save(ByVal strXML As String)
+    Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
         Dim cn As OleDbConnection = New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
         Try
@@ -280,7 +280,7 @@ Public Class CustomerReq
     ''' <summary>
     ''' This expects the table "Customer" as produced by LoadDataSet.
     ''' </summary>
-    Public Sub Save(ByVal obj As DataSet)
+    Public Sub Save(ByVal obj As DataSet) Implements IRequestObject.Save
         Dim cn As OleDbConnection = New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
 

@@ -213,7 +213,7 @@ Namespace NorthWindQueryObjects
         ''' Removes the rows matched by the current Filters in one statement. It runs outside any
         ''' transaction.
         ''' </summary>
-        Public Sub Delete() Implements IRequestObject.Delete
+        Public Sub Delete()
             Dim objConnection  As New OleDbConnection (ConnectString)
             Dim objCommand as New OleDbCommand()
             Try

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.Data.OleDb
 Imports VelreLor.Common.BusinessObject
-Imports VelreLor.Common.BusinessObject.BaseClass.IRequestObject
 Imports VelreLor.Common.BusinessObject.Filters
 
 Namespace NorthWindQueryObjects
@@ -116,7 +115,7 @@ Namespace NorthWindQueryObjects
 		''' Returns one OrderDetailColor per row, filled only through the attributes selected by
 		''' ShowedFields. An empty result gives an empty list, not Nothing.
 		''' </summary>
-		Public Function Load() As System.Collections.ArrayList Implements VelreLor.Common.BusinessObject.BaseClass.IRequestObject.Load
+		Public Function Load() As System.Collections.ArrayList
 			Dim ObjList As New ArrayList
 			Dim objMap As ArrayList
 			objMap = CXSharedDBFunctions.GetMap(Me.GetType.GetCustomAttributes(False), Me.ShowedFields)
@@ -148,7 +147,7 @@ Namespace NorthWindQueryObjects
 		''' when the reader closes, so callers must close the reader. It is closed here only if an
 		''' error comes before the reader is returned.
 		''' </summary>
-		Public Function LoadDataReader() As OleDb.OleDbDataReader Implements VelreLor.Common.BusinessObject.BaseClass.IRequestObject.LoadDataReader
+		Public Function LoadDataReader() As OleDb.OleDbDataReader
             Dim cn As New OleDbConnection(Me.ConnectString)
             Dim cmd As New OleDbCommand()
 
@@ -172,7 +171,7 @@ Namespace NorthWindQueryObjects
             End Try
         End Function
 
-		Public Sub Delete() Implements VelreLor.Common.BusinessObject.BaseClass.IRequestObject.Delete
+		Public Sub Delete()
 			Dim cn As New OleDbConnection(Me.ConnectString)
 			Dim cmd As New OleDbCommand()
 			Dim strSQL As String
@@ -202,7 +201,7 @@ Namespace NorthWindQueryObjects
 		''' Update runs inside one ReadCommitted transaction. The transaction commits only if Update
 		''' returns without error; otherwise it is rolled back and the error rethrown.
 		''' </summary>
-		Public Sub Save(ByVal strXML As String)
+		Public Sub Save(ByVal strXML As String) Implements VelreLor.Common.BusinessObject.BaseClass.IRequestObject.Save
 			Dim trans As OleDbTransaction
 
 			Dim cn As New OleDbConnection(Me.ConnectString)
@@ -251,7 +250,7 @@ Namespace NorthWindQueryObjects
 		''' Each row's RowState chooses insert, update or delete. Unchanged and Detached rows are
 		''' skipped. The table must be named OrderDetailColor.
 		''' </summary>
-		Public Sub Save(ByVal obj As DataSet)
+		Public Sub Save(ByVal obj As DataSet) Implements VelreLor.Common.BusinessObject.BaseClass.IRequestObject.Save
 			Dim trans As OleDbTransaction
 			Dim cn As New OleDbConnection(Me.ConnectString)
 

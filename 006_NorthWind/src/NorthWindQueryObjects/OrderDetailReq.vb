@@ -91,7 +91,7 @@ Namespace NorthWindQueryObjects
             Return Filters.WhereClause(strSrcTable, CObj(cmd))
         End Function
 
-        Public Function LoadDataSet() As DataSet
+        Public Function LoadDataSet() As DataSet Implements IRequestObject.LoadDataSet
             Dim strSQL As String
             Dim drtDataAdapter As New OleDbDataAdapter
             Dim cn As New OleDbConnection(ConnectString)
@@ -305,7 +305,7 @@ Namespace NorthWindQueryObjects
             End Try
         End Sub
 
-        Public Sub Save(ByVal strXML As String)
+        Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
             Dim cn As New OleDbConnection(ConnectString)
             Dim trans As OleDbTransaction = Nothing
             Try
@@ -364,7 +364,7 @@ Namespace NorthWindQueryObjects
             End Try
         End Sub
 
-        Public Sub Save(ByVal obj As DataSet)
+        Public Sub Save(ByVal obj As DataSet) Implements IRequestObject.Save
             Dim cn As New OleDbConnection(ConnectString)
             Dim trans As OleDbTransaction = Nothing
             Try

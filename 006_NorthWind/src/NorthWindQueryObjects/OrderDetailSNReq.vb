@@ -16,7 +16,7 @@ Namespace NorthWindQueryObjects
 CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="ProductID", DataType:=3, Size:=4, IsPrimaryKey:=True, FieldNumber:=4), _
 CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="OrderID", DataType:=3, Size:=4, IsPrimaryKey:=True, FieldNumber:=8)> _
 Public Class OrderDetailSNReq
-    Inherits BaseClass.IRequestObject
+    Implements BaseClass.IRequestObject
     Implements System.ICloneable
 
 #Region " Private data members "
@@ -26,7 +26,7 @@ Public Class OrderDetailSNReq
 #End Region
 
 #Region " Public properties "
-    Public Property Filters() As CXFilters
+    Public Property Filters() As CXFilters Implements BaseClass.IRequestObject.Filters
         Get
             Filters = mobjFilters
         End Get
@@ -55,7 +55,7 @@ Public Class OrderDetailSNReq
         End Set
     End Property
 
-    Public Property ConnectString() As String
+    Public Property ConnectString() As String Implements BaseClass.IRequestObject.ConnectString
         Get
             ConnectString = mstrConnectString
         End Get
@@ -87,7 +87,7 @@ Public Class OrderDetailSNReq
     Private Function WhereClause(ByVal strSrcTable As String, ByRef cmd As OleDbCommand) As String
         WhereClause = Filters.WhereClause(strSrcTable, cmd)
     End Function
-    Public Function LoadDataSet() As DataSet
+    Public Function LoadDataSet() As DataSet Implements BaseClass.IRequestObject.LoadDataSet
         Dim da As New OleDbDataAdapter
         Dim cn As New OleDbConnection(ConnectString)
         Dim cmd As New OleDbCommand
@@ -195,7 +195,7 @@ Public Class OrderDetailSNReq
 
     End Sub
 
-    Public Sub Save(ByVal strXML As String)
+    Public Sub Save(ByVal strXML As String) Implements BaseClass.IRequestObject.Save
         Dim cn As New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
         Try
@@ -231,7 +231,7 @@ Public Class OrderDetailSNReq
         End Try
     End Sub
 
-    Public Sub Save(ByVal obj As DataSet)
+    Public Sub Save(ByVal obj As DataSet) Implements BaseClass.IRequestObject.Save
         Dim cn As New OleDbConnection(ConnectString)
         Dim trans As OleDbTransaction
         Try

@@ -124,7 +124,7 @@ Namespace NorthWindQueryObjects
         ''' filter, so only rows under the selected products are loaded. Load, DBRowsToObject and
         ''' Save(DataSet) rely on these table names.
         ''' </summary>
-        Public Function LoadDataSet() As System.Data.DataSet
+        Public Function LoadDataSet() As System.Data.DataSet Implements IRequestObject.LoadDataSet
             Dim da As New System.Data.OleDb.OleDbDataAdapter
             Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
             Dim cmd As New System.Data.OleDb.OleDbCommand
@@ -215,7 +215,7 @@ Namespace NorthWindQueryObjects
             Dim objCol As New System.Collections.ArrayList
             ' The column map is built once from the attributes and ShowedFields, then reused for
             ' every row.
-            Dim objMapColl As ArrayList = GetMap(Me.GetType().GetCustomAttributes(False), ShowedFields)
+            Dim objMapColl As ArrayList = CXSharedDBFunctions.GetMap(Me.GetType().GetCustomAttributes(False), ShowedFields)
             Dim objdataSource As System.Data.DataSet = LoadDataSet()
             Dim objrow As System.Data.DataRow
             For Each objrow In objdataSource.Tables("Product").Rows
@@ -233,7 +233,7 @@ Namespace NorthWindQueryObjects
             Dim intCounter As Integer
             For intCounter = 1 To objMap.Count
                 With CType(objMap.Item(intCounter - 1), CXDBInfoAttribute)
-                    DataRowToCXObject(objRow, CType(obj, Object), .PropertyDBName, .PropertyName, .IsPrimaryKey)
+                    CXSharedDBFunctions.DataRowToCXObject(objRow, CType(obj, Object), .PropertyDBName, .PropertyName, .IsPrimaryKey)
                 End With
             Next
             Dim objreqOrderDetail As New OrderDetailReq("")
@@ -243,7 +243,7 @@ Namespace NorthWindQueryObjects
             Try
                 objrows = objRow.GetChildRows("ProductOrderDetail")
                 Dim col As New ArrayList
-                Dim objMapColl As ArrayList = GetMap(objreqOrderDetail.GetType().GetCustomAttributes(False), 0)
+                Dim objMapColl As ArrayList = CXSharedDBFunctions.GetMap(objreqOrderDetail.GetType().GetCustomAttributes(False), 0)
                 ' A product with no lines gives an empty array. UBound is -1, so the loop runs
                 ' zero times and OrderDetail is an empty list.
                 For intCounter = 0 To UBound(objrows)
@@ -315,7 +315,7 @@ Namespace NorthWindQueryObjects
         ''' The whole XML update runs in one ReadCommitted transaction. The rollback runs only when
         ''' BeginTransaction succeeded, which is why trans is tested for Nothing.
         ''' </summary>
-        Public Sub Save(ByVal strXML As String)
+        Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
             Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
             Dim trans As System.Data.OleDb.OleDbTransaction = Nothing
             Try
@@ -363,7 +363,7 @@ Namespace NorthWindQueryObjects
         ''' Product rows are written before OrderDetail rows. Detached and Unchanged rows are
         ''' skipped, and each other RowState maps to an insert, an update or a delete.
         ''' </summary>
-        Public Sub Save(ByVal obj As System.Data.DataSet)
+        Public Sub Save(ByVal obj As System.Data.DataSet) Implements IRequestObject.Save
             Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
             Dim trans As System.Data.OleDb.OleDbTransaction = Nothing
             Dim objRow As System.Data.DataRow
@@ -417,15 +417,15 @@ Namespace NorthWindQueryObjects
         End Sub
 
         Friend Sub Update(ByVal obj As NorthWindStatefulObjects.Product, ByVal cn As System.Data.OleDb.OleDbConnection, ByVal trans As System.Data.OleDb.OleDbTransaction)
-            DBUpdateObject(obj, Me.GetType().GetCustomAttributes(False), cn, trans)
+            CXSharedDBFunctions.DBUpdateObject(obj, Me.GetType().GetCustomAttributes(False), cn, trans)
         End Sub
 
         Friend Sub Update(ByVal objRow As System.Data.DataRow, ByVal cn As System.Data.OleDb.OleDbConnection, ByVal trans As System.Data.OleDb.OleDbTransaction, ByVal UpdateType As CXUpdateType)
-            DBUpdateDataRow(objRow, Me.GetType().GetCustomAttributes(False), cn, trans, UpdateType)
+            CXSharedDBFunctions.DBUpdateDataRow(objRow, Me.GetType().GetCustomAttributes(False), cn, trans, UpdateType)
         End Sub
 
         Friend Sub Update(ByVal strXML As String, ByVal cn As System.Data.OleDb.OleDbConnection, ByVal trans As System.Data.OleDb.OleDbTransaction)
-            DBUpdateXML(strXML, Me.GetType().GetCustomAttributes(False), cn, trans)
+            CXSharedDBFunctions.DBUpdateXML(strXML, Me.GetType().GetCustomAttributes(False), cn, trans)
         End Sub
 
         ''' <summary>
@@ -433,7 +433,7 @@ Namespace NorthWindQueryObjects
         ''' request classes call it to build their joined queries.
         ''' </summary>
         Friend Function GetFieldSQL() As String
-            Return DBSelectFieldSQL(Me.GetType().GetCustomAttributes(False), Me.mlngShowedFields)
+            Return CXSharedDBFunctions.DBSelectFieldSQL(Me.GetType().GetCustomAttributes(False), Me.mlngShowedFields)
         End Function
 
         ''' <summary>

@@ -83,7 +83,7 @@ Public Class ShipperReq
     ''' Fills a table named "Shipper". Load and Save(DataSet) read that exact name. The connection
     ''' is closed on both paths and the error is rethrown.
     ''' </summary>
-    Public Function LoadDataSet() As DataSet
+    Public Function LoadDataSet() As DataSet Implements IRequestObject.LoadDataSet
         Dim objAdapter As New System.Data.OleDb.OleDbDataAdapter
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim cmd As New System.Data.OleDb.OleDbCommand
@@ -192,7 +192,7 @@ Public Class ShipperReq
     ''' Each Save opens its own connection and uses one ReadCommitted transaction. The rollback is
     ''' guarded because trans stays Nothing if Open or BeginTransaction fails.
     ''' </summary>
-    Public Sub Save(ByVal strXML As String)
+    Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim trans As System.Data.OleDb.OleDbTransaction
 
@@ -228,7 +228,7 @@ Public Class ShipperReq
     ''' Dispatches by RowState: Added, Modified or Deleted. Other rows are skipped. The table must
     ''' be named "Shipper".
     ''' </summary>
-    Public Sub Save(ByVal obj As DataSet)
+    Public Sub Save(ByVal obj As DataSet) Implements IRequestObject.Save
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim trans As System.Data.OleDb.OleDbTransaction
         Dim objRow As DataRow

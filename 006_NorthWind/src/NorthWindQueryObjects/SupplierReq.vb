@@ -111,7 +111,7 @@ Public Class SupplierReq
     ''' and Save(DataSet) read that exact table name. The connection is closed on success and on
     ''' failure, and the error is rethrown.
     ''' </summary>
-    Public Function LoadDataSet() As DataSet
+    Public Function LoadDataSet() As DataSet Implements IRequestObject.LoadDataSet
         Dim objAdapter As New System.Data.OleDb.OleDbDataAdapter
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim cmd As New System.Data.OleDb.OleDbCommand
@@ -226,7 +226,7 @@ Public Class SupplierReq
     ''' commit on success, roll back and rethrow on failure. trans is still Nothing if Open or
     ''' BeginTransaction fails, hence the guard.
     ''' </summary>
-    Public Sub Save(ByVal strXML As String)
+    Public Sub Save(ByVal strXML As String) Implements IRequestObject.Save
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim trans As System.Data.OleDb.OleDbTransaction
 
@@ -262,7 +262,7 @@ Public Class SupplierReq
     ''' Rows are dispatched by RowState: Added inserts, Modified updates, Deleted deletes. Unchanged
     ''' and Detached rows are skipped. The table must be named "Supplier", as LoadDataSet produces.
     ''' </summary>
-    Public Sub Save(ByVal obj As DataSet)
+    Public Sub Save(ByVal obj As DataSet) Implements IRequestObject.Save
         Dim cn As New System.Data.OleDb.OleDbConnection(ConnectString)
         Dim trans As System.Data.OleDb.OleDbTransaction
         Dim objRow As DataRow
