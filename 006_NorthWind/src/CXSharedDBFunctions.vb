@@ -16,30 +16,33 @@ Public Class CXSharedDBFunctions
         Dim i
         Dim ValuesToSet(0)
 
-        ' Null columns are passed as DBNull, so the target property must accept DBNull as well as
-        ' the column's type.
+        ' Null columns leave the property at Nothing, the empty value of its type.
         If dr.IsNull(strColName) Then
-            ValuesToSet(0) = DBNull.Value
+            ValuesToSet(0) = Nothing
         Else
             ValuesToSet(0) = dr(strColName)
         End If
 
+        ' Friend setters count too: loading fills the keys that are read-only outside 006.
         obj.GetType.InvokeMember(strPropertyName, _
-            BindingFlags.SetProperty, _
+            BindingFlags.SetProperty Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance, _
             Nothing, _
             obj, _
             ValuesToSet)
 
-        ' Loading the key into the prefixed property as well keeps the loaded key for later update
-        ' or delete commands, which read their key parameters from that property.
+        ' Loading the key into the Friend Old property as well keeps the loaded key for later update
+        ' or delete commands, which read their OLD___ key parameters from that property.
         If blnPK Then
             'set the old primary key property
-            obj.GetType.InvokeMember(PK_PREFIX & strPropertyName, _
-                BindingFlags.SetProperty, _
+            obj.GetType.InvokeMember("Old" & strPropertyName, _
+                BindingFlags.SetProperty Or BindingFlags.NonPublic Or BindingFlags.Instance, _
                 Nothing, _
                 obj, _
                 ValuesToSet)
         End If
+        ' A loaded object is stored and unchanged.
+        CType(obj, BaseClass.CXStatefulBase).IsNew = False
+        CType(obj, BaseClass.CXStatefulBase).IsDirty = False
 
     End Sub
 
@@ -99,8 +102,10 @@ Public Class CXSharedDBFunctions
         'Assign value to parameter from object
         Dim p As OleDbParameter
         For Each p In cmd.Parameters
-            'Assign value to each parameter
-            p.Value = CallByName(CallByName(obj, Right(p.ParameterName, Len(p.ParameterName) - 1), CallType.Get), "Value", CallType.Get)
+            'Assign value to each parameter; an OLD___ key comes from the Friend Old property
+            p.Value = obj.GetType.InvokeMember(Replace(p.ParameterName.Substring(1), PK_PREFIX, "Old"), _
+                BindingFlags.GetProperty Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance, _
+                Nothing, obj, Nothing)
         Next
 
         Try
@@ -165,6 +170,7 @@ Public Class CXSharedDBFunctions
         Dim cmd As New OleDbCommand
         Dim p As OleDbParameter
         Dim strColumnName As String
+        Dim attr As CXAttribute.CXDBInfoAttribute
 
         Select Case UpdateType
             Case CXUpdateType.cxuDelete
@@ -187,6 +193,10 @@ Public Class CXSharedDBFunctions
                 ' reach this branch.
                 p.Value = objRow(strColumnName, DataRowVersion.Original)
             Else
+                ' The parameter carries the property name, the row's column the field's name.
+                For Each attr In GetMap(attrs)
+                    If attr.PropertyName = strColumnName Then strColumnName = attr.PropertyDBName
+                Next
                 p.Value = objRow(strColumnName, DataRowVersion.Current)
             End If
         Next
@@ -240,7 +250,8 @@ Public Class CXSharedDBFunctions
                 attr = attrs(i)
                 'retrieval value from xmlNode
                 Try
-                    ValueElm = xmlDOC.SelectSingleNode("//root/" & attr.DBFieldName)
+                    ' The elements carry the property names, as the parameters do.
+                    ValueElm = xmlDOC.SelectSingleNode("//root/" & attr.PropertyName)
                     If (Not ValueElm Is Nothing) Then
                         'mark field number bitwise
                         lngSelectedFields = lngSelectedFields Or attr.FieldNumber

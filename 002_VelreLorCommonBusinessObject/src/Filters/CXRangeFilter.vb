@@ -58,7 +58,7 @@ Public Class CXRangeFilter
             InitSelectCmdParams(cmd, False, FilterIndex)
         ElseIf blnNot2 Then
             BetweenAndClause = strSrcTable & ".[" & ColumnName & "] = @" & FilterIndex & SafeColumnName()
-            InitSelectCmdParams(cmd, False, FilterIndex)
+            cmd.Parameters.Add("@" & FilterIndex & SafeColumnName(), Convert.ChangeType(Value2, Type.GetType(DataType)))
         Else
             BetweenAndClause = ""
         End If

@@ -287,8 +287,8 @@ Public Class CategoryReq
             ' Product rows are deleted before Category rows, and both deletes use the same
             ' category filter.
             If Me.IncludeChildren Then
-                strSQL = "DELETE FROM Products "
-                strSQL = strSQL & WhereClause("Categories", cmd)
+                strSQL = "DELETE FROM Products WHERE CategoryID IN (SELECT CategoryID FROM Categories "
+                strSQL = strSQL & WhereClause("Categories", cmd) & ")"
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
             End If

@@ -283,13 +283,17 @@ Namespace NorthWindQueryObjects
                 If Me.IncludeChildren = True Then
                     ' First delete any Child rows then the parent rows
                     ' Delete any SN Child rows
-                    strSQL = "DELETE FROM [Order Detail SerialNumbers] "
-                    strSQL = strSQL & Me.WhereClause("Order Details", cm)
+                    strSQL = "DELETE FROM [Order Detail SerialNumbers] WHERE EXISTS (SELECT * FROM [Order Details] " & _
+                        "WHERE [Order Details].OrderID = [Order Detail SerialNumbers].OrderID AND " & _
+                        "[Order Details].ProductID = [Order Detail SerialNumbers].ProductID"
+                    strSQL = strSQL & Replace(Me.WhereClause("Order Details", cm), " WHERE ", " AND ", 1, 1) & ")"
                     cm.CommandText = strSQL
                     cm.ExecuteNonQuery()
                     ' Delete any Color Child rows
-                    strSQL = "DELETE FROM [Order Detail Color] "
-                    strSQL = strSQL & Me.WhereClause("Order Details", cm)
+                    strSQL = "DELETE FROM [Order Detail Color] WHERE EXISTS (SELECT * FROM [Order Details] " & _
+                        "WHERE [Order Details].OrderID = [Order Detail Color].OrderID AND " & _
+                        "[Order Details].ProductID = [Order Detail Color].ProductID"
+                    strSQL = strSQL & Replace(Me.WhereClause("Order Details", cm), " WHERE ", " AND ", 1, 1) & ")"
                     cm.CommandText = strSQL
                     cm.ExecuteNonQuery()
                 End If

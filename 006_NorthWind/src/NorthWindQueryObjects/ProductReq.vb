@@ -293,9 +293,9 @@ Namespace NorthWindQueryObjects
                 cmd.CommandType = CommandType.Text
                 cn.Open()
                 If Me.IncludeChildren Then
-                    strSQL = "DELETE FROM [Order Details] "
+                    strSQL = "DELETE FROM [Order Details] WHERE ProductID IN (SELECT ProductID FROM Products "
                     strSQL = strSQL & Me.WhereClause( _
-                        "Products", cmd)
+                        "Products", cmd) & ")"
                     cmd.CommandText = strSQL
                     cmd.ExecuteNonQuery()
                 End If

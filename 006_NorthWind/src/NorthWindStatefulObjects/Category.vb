@@ -33,10 +33,13 @@ Public Class Category
     ''' CategoryID has no public setter and is mapped as auto-incremental and non-updatable, so
     ''' public code cannot assign it.
     ''' </summary>
-    Public ReadOnly Property CategoryID() As Integer
+    Public Property CategoryID() As Integer
         Get
             CategoryID = mlngCategoryID
         End Get
+        Friend Set(ByVal Value As Integer)
+            mlngCategoryID = Value
+        End Set
     End Property
 
     Public Property Description() As String

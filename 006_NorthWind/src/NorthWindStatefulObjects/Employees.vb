@@ -66,12 +66,15 @@ Public Class Employees
     End Property
 
     ''' <summary>
-    ''' There is no setter, so callers cannot change the ID through this class.
+    ''' The setter is Friend, for loading, so callers cannot change the ID through this class.
     ''' </summary>
-    Public ReadOnly Property EmployeeID() As Integer
+    Public Property EmployeeID() As Integer
         Get
             EmployeeID = mlngEmployeeID
         End Get
+        Friend Set(ByVal Value As Integer)
+            mlngEmployeeID = Value
+        End Set
     End Property
     Public Property LastName() As String
         Get

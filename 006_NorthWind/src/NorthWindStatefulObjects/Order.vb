@@ -192,22 +192,29 @@ Public Class Order
 	End Property
 
 	''' <summary>
-	''' Read-only here, so ShipRegion cannot be assigned or marked dirty through this class, unlike
-	''' the other ship fields.
+	''' Only loading assigns it (Friend setter), so ShipRegion cannot be assigned or marked dirty
+	''' through this class, unlike the other ship fields.
 	''' </summary>
-	Public ReadOnly Property ShipRegion() As String
+	Public Property ShipRegion() As String
 		Get
 			ShipRegion = mstrShipRegion
 		End Get
+		Friend Set(ByVal Value As String)
+			mstrShipRegion = Value
+		End Set
 	End Property
 
 	''' <summary>
-	''' No setter, so OrderID can't be changed through this object and never sets IsDirty.
+	''' Only loading sets it (Friend setter), so OrderID can't be changed through this object and
+	''' never sets IsDirty.
 	''' </summary>
-	Public ReadOnly Property OrderID() As Integer
+	Public Property OrderID() As Integer
 		Get
 			OrderID = mlngOrderID
 		End Get
+		Friend Set(ByVal Value As Integer)
+			mlngOrderID = Value
+		End Set
 	End Property
 
 	Public Property CustomerID() As String

@@ -104,12 +104,15 @@ Public Class OrderDetail
 	End Property
 
 	''' <summary>
-	''' No setter in this class, so changing the name never marks the line dirty.
+	''' Only loading sets it (Friend setter), so changing the name never marks the line dirty.
 	''' </summary>
-	Public ReadOnly Property ProductName() As String
+	Public Property ProductName() As String
 		Get
 			ProductName = mstrProductName
 		End Get
+		Friend Set(ByVal Value As String)
+			mstrProductName = Value
+		End Set
 	End Property
 
 	Public Property Quantity() As Short

@@ -103,12 +103,16 @@ Public Class OrderDetailColor
 	End Property
 
 	''' <summary>
-	''' Read-only, matching the auto-incremental, non-updatable LineID column.
+	''' Read-only outside 006 (Friend setter, for loading), matching the auto-incremental,
+	''' non-updatable LineID column.
 	''' </summary>
-	Public ReadOnly Property LineID() As Integer
+	Public Property LineID() As Integer
 		Get
 			LineID = mlngLineID
 		End Get
+		Friend Set(ByVal Value As Integer)
+			mlngLineID = Value
+		End Set
 	End Property
 
 End Class

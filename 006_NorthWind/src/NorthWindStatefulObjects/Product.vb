@@ -79,13 +79,16 @@ Namespace NorthWindStatefulObjects
         End Property
 
         ''' <summary>
-        ''' Read-only here. The ProductReq mapping marks ProductID as an auto-incremented,
+        ''' Read-only outside 006 (Friend setter, for loading). The ProductReq mapping marks ProductID as an auto-incremented,
         ''' non-updatable primary key.
         ''' </summary>
-        Public ReadOnly Property ProductID() As Int32
+        Public Property ProductID() As Int32
             Get
                 Return mlngProductID
             End Get
+            Friend Set(ByVal Value As Int32)
+                mlngProductID = Value
+            End Set
         End Property
 
         Public Property ProductName() As String

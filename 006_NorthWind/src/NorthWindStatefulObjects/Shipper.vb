@@ -45,10 +45,13 @@ Public Class Shipper
 			Me.IsDirty = True
         End Set
     End Property
-    Public ReadOnly Property ShipperID() As Integer
+    Public Property ShipperID() As Integer
         Get
             Return mlngShipperID
         End Get
+        Friend Set(ByVal Value As Integer)
+            mlngShipperID = Value
+        End Set
     End Property
 End Class
 End Namespace

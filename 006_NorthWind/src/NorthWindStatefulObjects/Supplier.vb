@@ -161,13 +161,16 @@ Public Class Supplier
         End Set
     End Property
     ''' <summary>
-    ''' No public setter, matching the key attribute (auto-numbered, non-updatable). Nothing in this
-    ''' class sets mlngSupplierID or mblnfSupplierID__.
+    ''' No public setter, matching the key attribute (auto-numbered, non-updatable). Only loading
+    ''' sets mlngSupplierID, through the Friend setter.
     ''' </summary>
-    Public ReadOnly Property SupplierID() As Integer
+    Public Property SupplierID() As Integer
         Get
             Return mlngSupplierID
         End Get
+        Friend Set(ByVal Value As Integer)
+            mlngSupplierID = Value
+        End Set
     End Property
 End Class
 End Namespace
