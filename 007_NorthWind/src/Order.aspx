@@ -35,6 +35,7 @@
 <EditItemTemplate><asp:TextBox id="Order___ShipAddressE" runat="server" Text='<%# Eval("ShipAddress") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="ShipCity"><ItemTemplate><%# Eval("ShipCity") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="Order___ShipCityE" runat="server" Text='<%# Eval("ShipCity") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:BoundColumn DataField="ShipRegion" SortExpression="ShipRegion" ReadOnly="True" />
 <asp:TemplateColumn SortExpression="ShipPostalCode"><ItemTemplate><%# Eval("ShipPostalCode") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="Order___ShipPostalCodeE" runat="server" Text='<%# Eval("ShipPostalCode") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="ShipCountry"><ItemTemplate><%# Eval("ShipCountry") %></ItemTemplate>

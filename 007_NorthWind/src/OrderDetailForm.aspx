@@ -19,12 +19,12 @@
 <HeaderStyle CssClass="ListHeader" /><ItemStyle CssClass="ListItemOdd" /><AlternatingItemStyle CssClass="ListItemEven" />
 <Columns>
 <asp:TemplateColumn><ItemTemplate><asp:HyperLink runat="server" NavigateUrl='<%# "OrderDetailSNForm.aspx?OrderID=" + Server.UrlEncode(Eval("OrderID").ToString()) + "&ProductID=" + Server.UrlEncode(Eval("ProductID").ToString()) + "&SerialNumber=" + Server.UrlEncode(Eval("SerialNumber").ToString()) %>' Text="Form" /><asp:TextBox id="OrderDetailSN___OrderID___" runat="server" Visible="False" Text='<%# Eval("OrderID") %>' /><asp:TextBox id="OrderDetailSN___ProductID___" runat="server" Visible="False" Text='<%# Eval("ProductID") %>' /><asp:TextBox id="OrderDetailSN___SerialNumber___" runat="server" Visible="False" Text='<%# Eval("SerialNumber") %>' /></ItemTemplate></asp:TemplateColumn>
-<asp:TemplateColumn SortExpression="SerialNumber"><ItemTemplate><%# Eval("SerialNumber") %></ItemTemplate>
-<EditItemTemplate><asp:TextBox id="OrderDetailSN___SerialNumberE" runat="server" Text='<%# Eval("SerialNumber") %>' /></EditItemTemplate></asp:TemplateColumn>
-<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
-<EditItemTemplate><asp:TextBox id="OrderDetailSN___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="OrderID"><ItemTemplate><%# Eval("OrderID") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="OrderDetailSN___OrderIDE" runat="server" Text='<%# Eval("OrderID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
+<EditItemTemplate><asp:TextBox id="OrderDetailSN___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="SerialNumber"><ItemTemplate><%# Eval("SerialNumber") %></ItemTemplate>
+<EditItemTemplate><asp:TextBox id="OrderDetailSN___SerialNumberE" runat="server" Text='<%# Eval("SerialNumber") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:EditCommandColumn EditText="Edit" UpdateText="Update" CancelText="Cancel" />
 <asp:ButtonColumn CommandName="Delete" Text="Delete" />
 </Columns>
@@ -34,12 +34,12 @@
 <Columns>
 <asp:TemplateColumn><ItemTemplate><asp:TextBox id="OrderDetailColor___LineID___" runat="server" Visible="False" Text='<%# Eval("LineID") %>' /><asp:TextBox id="OrderDetailColor___ProductID___" runat="server" Visible="False" Text='<%# Eval("ProductID") %>' /><asp:TextBox id="OrderDetailColor___OrderID___" runat="server" Visible="False" Text='<%# Eval("OrderID") %>' /></ItemTemplate></asp:TemplateColumn>
 <asp:BoundColumn DataField="LineID" SortExpression="LineID" ReadOnly="True" />
-<asp:TemplateColumn SortExpression="Color"><ItemTemplate><cx:LookupLabel id="OrderDetailColor___ColorL" runat="server" OnInit="LoadLookup" SelectedValue='<%# Eval("Color") %>' /></ItemTemplate>
-<EditItemTemplate><cx:DropdownListEx id="OrderDetailColor___ColorE" runat="server" OnInit="LoadLookup" SelectedValue='<%# Eval("Color") %>' /></EditItemTemplate></asp:TemplateColumn>
-<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
-<EditItemTemplate><asp:TextBox id="OrderDetailColor___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="OrderID"><ItemTemplate><%# Eval("OrderID") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="OrderDetailColor___OrderIDE" runat="server" Text='<%# Eval("OrderID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
+<EditItemTemplate><asp:TextBox id="OrderDetailColor___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="Color"><ItemTemplate><cx:LookupLabel id="OrderDetailColor___ColorL" runat="server" OnInit="LoadLookup" SelectedValue='<%# Eval("Color") %>' /></ItemTemplate>
+<EditItemTemplate><cx:DropdownListEx id="OrderDetailColor___ColorE" runat="server" OnInit="LoadLookup" SelectedValue='<%# Eval("Color") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="Qty"><ItemTemplate><%# Eval("Qty") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="OrderDetailColor___QtyE" runat="server" Text='<%# Eval("Qty") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:EditCommandColumn EditText="Edit" UpdateText="Update" CancelText="Cancel" />

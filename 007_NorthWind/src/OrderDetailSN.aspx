@@ -13,12 +13,12 @@
 <HeaderStyle CssClass="ListHeader" /><ItemStyle CssClass="ListItemOdd" /><AlternatingItemStyle CssClass="ListItemEven" /><PagerStyle Mode="NumericPages" CssClass="Pager" />
 <Columns>
 <asp:TemplateColumn><ItemTemplate><asp:HyperLink runat="server" NavigateUrl='<%# "OrderDetailSNForm.aspx?OrderID=" + Eval("OrderID") + "&ProductID=" + Eval("ProductID") + "&SerialNumber=" + Server.UrlEncode(Eval("SerialNumber").ToString()) %>' Text="Form" /><asp:TextBox id="OrderDetailSN___SerialNumber___" runat="server" Visible="False" Text='<%# Eval("SerialNumber") %>' /><asp:TextBox id="OrderDetailSN___ProductID___" runat="server" Visible="False" Text='<%# Eval("ProductID") %>' /><asp:TextBox id="OrderDetailSN___OrderID___" runat="server" Visible="False" Text='<%# Eval("OrderID") %>' /></ItemTemplate></asp:TemplateColumn>
-<asp:TemplateColumn SortExpression="SerialNumber"><ItemTemplate><%# Eval("SerialNumber") %></ItemTemplate>
-<EditItemTemplate><asp:TextBox id="OrderDetailSN___SerialNumberE" runat="server" Text='<%# Eval("SerialNumber") %>' /></EditItemTemplate></asp:TemplateColumn>
-<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
-<EditItemTemplate><asp:TextBox id="OrderDetailSN___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:TemplateColumn SortExpression="OrderID"><ItemTemplate><%# Eval("OrderID") %></ItemTemplate>
 <EditItemTemplate><asp:TextBox id="OrderDetailSN___OrderIDE" runat="server" Text='<%# Eval("OrderID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="ProductID"><ItemTemplate><%# Eval("ProductID") %></ItemTemplate>
+<EditItemTemplate><asp:TextBox id="OrderDetailSN___ProductIDE" runat="server" Text='<%# Eval("ProductID") %>' /></EditItemTemplate></asp:TemplateColumn>
+<asp:TemplateColumn SortExpression="SerialNumber"><ItemTemplate><%# Eval("SerialNumber") %></ItemTemplate>
+<EditItemTemplate><asp:TextBox id="OrderDetailSN___SerialNumberE" runat="server" Text='<%# Eval("SerialNumber") %>' /></EditItemTemplate></asp:TemplateColumn>
 <asp:EditCommandColumn EditText="Edit" UpdateText="Update" CancelText="Cancel" />
 <asp:ButtonColumn CommandName="Delete" Text="Delete" />
 </Columns>

@@ -39,12 +39,12 @@ Namespace WebControls
         <Category("Appearance"), _
          Bindable(True), _
          DefaultValue("")> _
-        Public Property SelectedValue() As Object
+        Public Overrides Property SelectedValue() As String
             Get
                 Return ViewState("SelectedValue")
             End Get
 
-            Set(ByVal Value As Object)
+            Set(ByVal Value As String)
                 ViewState("SelectedValue") = Value
             End Set
         End Property
@@ -84,12 +84,12 @@ Namespace WebControls
         <Category("Appearance"), _
          Bindable(True), _
          DefaultValue("")> _
-        Public Property SelectedValue() As Object
+        Public Overrides Property SelectedValue() As String
             Get
                 Return ViewState("SelectedValue")
             End Get
 
-            Set(ByVal Value As Object)
+            Set(ByVal Value As String)
                 ViewState("SelectedValue") = Value
             End Set
         End Property
