@@ -13,7 +13,7 @@ Imports NorthWind.NorthWindQueryObjects
 Public Class CXMainProxy
     Implements IMainProxy
 
-    Private mStringResMgr As New Resources.ResourceManager("NorthWind.StringTable", GetType(CXMainProxy).Module.Assembly)
+    Private mStringResMgr As New Resources.ResourceManager("NorthWindUI.StringTable", GetType(CXMainProxy).Module.Assembly)
     Private mstrSitePath As String
     Private mstrConnectString As String
     Private mobjLayout As CXLayoutFile
