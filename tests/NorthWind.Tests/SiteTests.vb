@@ -39,7 +39,7 @@ Public Class SiteFixture
         For lngTry As Integer = 1 To 120
             Threading.Thread.Sleep(500)
             Try
-                New WebClient().DownloadString(BaseUrl & "styles.css")
+                Call New WebClient().DownloadString(BaseUrl & "styles.css")
                 Exit For
             Catch ex As WebException
             End Try
