@@ -235,7 +235,7 @@ Public Class EmployeesForm
         objNode = objRootNode.AppendChild(objDoc.CreateElement("HireDate"))
         ' HireDate comes from the calendar control, while BirthDate is sent as whatever text was
         ' typed.
-        objNode.SetAttribute("val", CType(Me.Employees___HireDateX.SelectedDate, String))
+        objNode.SetAttribute("val", "" & Me.Employees___HireDateX.SelectedDate)
         objNode = objRootNode.AppendChild(objDoc.CreateElement("Address"))
         objNode.SetAttribute("val", Me.Employees___AddressX.Text)
         objNode = objRootNode.AppendChild(objDoc.CreateElement("City"))

@@ -217,10 +217,10 @@ Public Class OrderForm
         objNode.SetAttribute("val", Order___EmployeeIDX.SelectedValue)
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("OrderDate"))
-        objNode.SetAttribute("val", Order___OrderDateX.SelectedDate)
+        objNode.SetAttribute("val", "" & Order___OrderDateX.SelectedDate)
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("RequiredDate"))
-        objNode.SetAttribute("val", Order___RequiredDateX.SelectedDate)
+        objNode.SetAttribute("val", "" & Order___RequiredDateX.SelectedDate)
 
         objNode = objRoot.AppendChild(objXMLDoc.CreateElement("ShipCity"))
         objNode.SetAttribute("val", Order___ShipCityX.Text)

@@ -7,8 +7,8 @@ Imports System.Web
 
 ''' <summary>
 ''' Serves the site with 007_NorthWind/run-site.sh (nginx and fastcgi-mono-server4 on a loopback port)
-''' from a copy of its folder, beside copies of the database and the layout, so the tests write to
-''' the copies only.
+''' from a copy of its folder, beside a copy of the layout and a database of its own, so the tests
+''' write to that one only.
 ''' </summary>
 Public Class SiteFixture
     Implements IDisposable
@@ -25,14 +25,22 @@ Public Class SiteFixture
         Copy(Path.Combine(strRepo, "007_NorthWind", "src"), Path.Combine(mstrRoot, "site"))
         Copy(Path.Combine(strRepo, "ui"), Path.Combine(mstrRoot, "ui"))
         Directory.CreateDirectory(Path.Combine(mstrRoot, "Data"))
-        File.Copy(Path.Combine(strRepo, "Data", "nwind.mdb"), Path.Combine(mstrRoot, "Data", "nwind.mdb"))
+        ' The database is made from the script as the build makes Data/nwind.mdb, which a site served
+        ' from the repository writes to.
+        Dim objStart As New ProcessStartInfo("sqlite3", "-bail """ & Path.Combine(mstrRoot, "Data", "nwind.mdb") & """")
+        objStart.UseShellExecute = False
+        objStart.RedirectStandardInput = True
+        Dim objSqlite As Process = Process.Start(objStart)
+        objSqlite.StandardInput.Write(File.ReadAllText(Path.Combine(strRepo, "Data", "nwind.sql")))
+        objSqlite.StandardInput.Close()
+        objSqlite.WaitForExit()
 
         Dim objListener As New TcpListener(IPAddress.Loopback, 0)
         objListener.Start()
         Dim lngPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
         objListener.Stop()
         BaseUrl = "http://127.0.0.1:" & lngPort & "/"
-        Dim objStart As New ProcessStartInfo("bash", String.Format("""{0}"" {1} ""{2}""", Path.Combine(strRepo, "007_NorthWind", "run-site.sh"), lngPort, Path.Combine(mstrRoot, "site")))
+        objStart = New ProcessStartInfo("bash", String.Format("""{0}"" {1} ""{2}""", Path.Combine(strRepo, "007_NorthWind", "run-site.sh"), lngPort, Path.Combine(mstrRoot, "site")))
         objStart.UseShellExecute = False
         objStart.EnvironmentVariables("NOBUILD") = "1"
         mobjHost = Process.Start(objStart)
