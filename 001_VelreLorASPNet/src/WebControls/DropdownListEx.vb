@@ -20,6 +20,7 @@ Namespace WebControls
             objListItem = MyBase.Items.FindByValue(SelectedValue)
             ' A value with no matching item leaves the list's own selection unchanged.
             If Not objListItem Is Nothing Then
+                MyBase.ClearSelection()
                 objListItem.Selected = True
             End If
 
@@ -27,15 +28,23 @@ Namespace WebControls
             MyBase.Render(writer)
         End Sub
 
+        ''' <summary>
+        ''' The choice posted back becomes the SelectedValue that the page reads.
+        ''' </summary>
+        Protected Overrides Function LoadPostData(ByVal postDataKey As String, ByVal postCollection As System.Collections.Specialized.NameValueCollection) As Boolean
+            SelectedValue = postCollection(postDataKey)
+            Return MyBase.LoadPostData(postDataKey, postCollection)
+        End Function
+
         <Category("Appearance"), _
          Bindable(True), _
          DefaultValue("")> _
-        Public Property SelectedValue() As Object
+        Public Overrides Property SelectedValue() As String
             Get
                 Return ViewState("SelectedValue")
             End Get
 
-            Set(ByVal Value As Object)
+            Set(ByVal Value As String)
                 ViewState("SelectedValue") = Value
             End Set
         End Property
@@ -75,12 +84,12 @@ Namespace WebControls
         <Category("Appearance"), _
          Bindable(True), _
          DefaultValue("")> _
-        Public Property SelectedValue() As Object
+        Public Overrides Property SelectedValue() As String
             Get
                 Return ViewState("SelectedValue")
             End Get
 
-            Set(ByVal Value As Object)
+            Set(ByVal Value As String)
                 ViewState("SelectedValue") = Value
             End Set
         End Property
