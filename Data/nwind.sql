@@ -3,42 +3,42 @@
 -- Types as the Jet replacement reads them: INTEGER PRIMARY KEY AUTOINCREMENT is an AutoNumber key,
 -- INT a Long Integer, SMALLINT an Integer, REAL a Single, CURRENCY a Currency, BIT a Yes/No,
 -- DATETIME a Date/Time kept as text 'yyyy-MM-dd HH:mm:ss', VARCHAR(n) a Text, LONGTEXT a Memo and
--- BLOB an OLE Object.
+-- BLOB an OLE Object. Text compares and sorts without regard to case, as in Jet.
 
 CREATE TABLE Categories (
     CategoryID INTEGER PRIMARY KEY AUTOINCREMENT,
-    CategoryName VARCHAR(15) NOT NULL,
-    Description LONGTEXT,
+    CategoryName VARCHAR(15) COLLATE NOCASE NOT NULL,
+    Description LONGTEXT COLLATE NOCASE,
     Picture BLOB
 );
 
 CREATE TABLE Suppliers (
     SupplierID INTEGER PRIMARY KEY AUTOINCREMENT,
-    CompanyName VARCHAR(40) NOT NULL,
-    ContactName VARCHAR(30),
-    ContactTitle VARCHAR(30),
-    Address VARCHAR(60),
-    City VARCHAR(15),
-    Region VARCHAR(15),
-    PostalCode VARCHAR(10),
-    Country VARCHAR(15),
-    Phone VARCHAR(24),
-    Fax VARCHAR(24),
-    HomePage LONGTEXT
+    CompanyName VARCHAR(40) COLLATE NOCASE NOT NULL,
+    ContactName VARCHAR(30) COLLATE NOCASE,
+    ContactTitle VARCHAR(30) COLLATE NOCASE,
+    Address VARCHAR(60) COLLATE NOCASE,
+    City VARCHAR(15) COLLATE NOCASE,
+    Region VARCHAR(15) COLLATE NOCASE,
+    PostalCode VARCHAR(10) COLLATE NOCASE,
+    Country VARCHAR(15) COLLATE NOCASE,
+    Phone VARCHAR(24) COLLATE NOCASE,
+    Fax VARCHAR(24) COLLATE NOCASE,
+    HomePage LONGTEXT COLLATE NOCASE
 );
 
 CREATE TABLE Shippers (
     ShipperID INTEGER PRIMARY KEY AUTOINCREMENT,
-    CompanyName VARCHAR(40) NOT NULL,
-    Phone VARCHAR(24)
+    CompanyName VARCHAR(40) COLLATE NOCASE NOT NULL,
+    Phone VARCHAR(24) COLLATE NOCASE
 );
 
 CREATE TABLE Products (
     ProductID INTEGER PRIMARY KEY AUTOINCREMENT,
-    ProductName VARCHAR(40) NOT NULL,
+    ProductName VARCHAR(40) COLLATE NOCASE NOT NULL,
     SupplierID INT,
     CategoryID INT,
-    QuantityPerUnit VARCHAR(20),
+    QuantityPerUnit VARCHAR(20) COLLATE NOCASE,
     UnitPrice CURRENCY DEFAULT 0,
     UnitsInStock SMALLINT DEFAULT 0,
     UnitsOnOrder SMALLINT DEFAULT 0,
@@ -47,58 +47,58 @@ CREATE TABLE Products (
 );
 
 CREATE TABLE Customers (
-    CustomerID VARCHAR(5) PRIMARY KEY,
-    CompanyName VARCHAR(40) NOT NULL,
-    ContactName VARCHAR(30),
-    ContactTitle VARCHAR(30),
-    Address VARCHAR(60),
-    City VARCHAR(15),
-    Region VARCHAR(15),
-    PostalCode VARCHAR(10),
-    Country VARCHAR(15),
-    Phone VARCHAR(24),
-    Fax VARCHAR(24),
-    [Phone 2] VARCHAR(24),
-    [Fax 2] VARCHAR(24),
-    [Cell Phone] VARCHAR(24),
-    [Cell Phone 2] VARCHAR(24)
+    CustomerID VARCHAR(5) COLLATE NOCASE PRIMARY KEY,
+    CompanyName VARCHAR(40) COLLATE NOCASE NOT NULL,
+    ContactName VARCHAR(30) COLLATE NOCASE,
+    ContactTitle VARCHAR(30) COLLATE NOCASE,
+    Address VARCHAR(60) COLLATE NOCASE,
+    City VARCHAR(15) COLLATE NOCASE,
+    Region VARCHAR(15) COLLATE NOCASE,
+    PostalCode VARCHAR(10) COLLATE NOCASE,
+    Country VARCHAR(15) COLLATE NOCASE,
+    Phone VARCHAR(24) COLLATE NOCASE,
+    Fax VARCHAR(24) COLLATE NOCASE,
+    [Phone 2] VARCHAR(24) COLLATE NOCASE,
+    [Fax 2] VARCHAR(24) COLLATE NOCASE,
+    [Cell Phone] VARCHAR(24) COLLATE NOCASE,
+    [Cell Phone 2] VARCHAR(24) COLLATE NOCASE
 );
 
 CREATE TABLE Employees (
     EmployeeID INTEGER PRIMARY KEY AUTOINCREMENT,
-    LastName VARCHAR(20) NOT NULL,
-    FirstName VARCHAR(10) NOT NULL,
-    Title VARCHAR(30),
-    TitleOfCourtesy VARCHAR(25),
+    LastName VARCHAR(20) COLLATE NOCASE NOT NULL,
+    FirstName VARCHAR(10) COLLATE NOCASE NOT NULL,
+    Title VARCHAR(30) COLLATE NOCASE,
+    TitleOfCourtesy VARCHAR(25) COLLATE NOCASE,
     BirthDate DATETIME,
     HireDate DATETIME,
-    Address VARCHAR(60),
-    City VARCHAR(15),
-    Region VARCHAR(15),
-    PostalCode VARCHAR(10),
-    Country VARCHAR(15),
-    HomePhone VARCHAR(24),
-    Extension VARCHAR(4),
+    Address VARCHAR(60) COLLATE NOCASE,
+    City VARCHAR(15) COLLATE NOCASE,
+    Region VARCHAR(15) COLLATE NOCASE,
+    PostalCode VARCHAR(10) COLLATE NOCASE,
+    Country VARCHAR(15) COLLATE NOCASE,
+    HomePhone VARCHAR(24) COLLATE NOCASE,
+    Extension VARCHAR(4) COLLATE NOCASE,
     Photo BLOB,
-    Notes LONGTEXT,
+    Notes LONGTEXT COLLATE NOCASE,
     ReportsTo INT
 );
 
 CREATE TABLE Orders (
     OrderID INTEGER PRIMARY KEY AUTOINCREMENT,
-    CustomerID VARCHAR(5),
+    CustomerID VARCHAR(5) COLLATE NOCASE,
     EmployeeID INT,
     OrderDate DATETIME,
     RequiredDate DATETIME,
     ShippedDate DATETIME,
     ShipVia INT,
     Freight CURRENCY DEFAULT 0,
-    ShipName VARCHAR(40),
-    ShipAddress VARCHAR(60),
-    ShipCity VARCHAR(15),
-    ShipRegion VARCHAR(15),
-    ShipPostalCode VARCHAR(10),
-    ShipCountry VARCHAR(15)
+    ShipName VARCHAR(40) COLLATE NOCASE,
+    ShipAddress VARCHAR(60) COLLATE NOCASE,
+    ShipCity VARCHAR(15) COLLATE NOCASE,
+    ShipRegion VARCHAR(15) COLLATE NOCASE,
+    ShipPostalCode VARCHAR(10) COLLATE NOCASE,
+    ShipCountry VARCHAR(15) COLLATE NOCASE
 );
 
 CREATE TABLE [Order Details] (
@@ -113,7 +113,7 @@ CREATE TABLE [Order Details] (
 CREATE TABLE [Order Detail SerialNumbers] (
     OrderID INT NOT NULL,
     ProductID INT NOT NULL,
-    SerialNumber VARCHAR(50) NOT NULL,
+    SerialNumber VARCHAR(50) COLLATE NOCASE NOT NULL,
     PRIMARY KEY (OrderID, ProductID, SerialNumber)
 );
 
@@ -121,7 +121,7 @@ CREATE TABLE [Order Detail Color] (
     LineID INTEGER PRIMARY KEY AUTOINCREMENT,
     OrderID INT NOT NULL,
     ProductID INT NOT NULL,
-    Color VARCHAR(50),
+    Color VARCHAR(50) COLLATE NOCASE,
     Qty INT DEFAULT 0
 );
 
