@@ -19,7 +19,7 @@ Public Class OrderDetailForm
     Protected WithEvents OrderDetail___QuantityX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents OrderDetail___UnitPriceX As Global.System.Web.UI.WebControls.TextBox
     Protected WithEvents dgOrderDetailSN As Global.System.Web.UI.WebControls.DataGrid
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
 
 #Region " Web Form Designer Generated Code "
 
@@ -118,7 +118,7 @@ Public Class OrderDetailForm
 
     Public Overrides ReadOnly Property Proxy() As VelreLor.Common.UserInterface.IMainProxy
         Get
-            Dim theProxy As VelreLor.ASPNet.CXMainProxy
+            Dim theProxy As CXMainProxy
             ' The proxy lives in the application Cache, so all users and requests share one
             ' instance. It is built again whenever the cache no longer holds it.
             theProxy = CType(Me.Cache.Item("MainProxy"), CXMainProxy)
@@ -143,7 +143,7 @@ Public Class OrderDetailForm
         objFilter = New CXRangeFilter
         objFilter.ColumnName = "ProductID"
         objFilter.DataType = "System.Int32"
-        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.EqualsTo
+        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equal
         objFilter.Value1 = ViewState("ProductID")
 
         mobjReq.Filters.Add(objFilter)
@@ -151,7 +151,7 @@ Public Class OrderDetailForm
         objFilter = New CXRangeFilter
         objFilter.ColumnName = "OrderID"
         objFilter.DataType = "System.Int32"
-        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.EqualsTo
+        objFilter.Operator = VelreLor.Common.BusinessObject.Filters.ConditionOperator.Equal
         objFilter.Value1 = ViewState("OrderID")
 
         mobjReq.Filters.Add(objFilter)
@@ -183,12 +183,14 @@ Public Class OrderDetailForm
         ' Paging is turned off so every detail row is bound. Then e.Item.ItemIndex matches the row
         ' position in the DefaultView.
         CXGridFormatter.FormatGrid(dgOrderDetailSN, "OrderDetailSN", Proxy, "OrderDetailSN_OrderDetail")
+        mobjDS.Tables("OrderDetailSN").DefaultView.Sort = CType(ViewState("_dgOrderDetailSN_SortExpression"), String)
         dgOrderDetailSN.DataSource = mobjDS.Tables("OrderDetailSN").DefaultView
         dgOrderDetailSN.DataBind()
 
         'dgOrderDetailColor 
         dgOrderDetailColor.AllowPaging = False
         CXGridFormatter.FormatGrid(dgOrderDetailColor, "OrderDetailColor", Proxy, "OrderDetailColor_OrderDetail")
+        mobjDS.Tables("OrderDetailColor").DefaultView.Sort = CType(ViewState("_dgOrderDetailColor_SortExpression"), String)
         dgOrderDetailColor.DataSource = mobjDS.Tables("OrderDetailColor").DefaultView
         dgOrderDetailColor.DataBind()
 
@@ -219,9 +221,9 @@ Public Class OrderDetailForm
         If bInsert Then
             ' Under implicit conversion, SetAttribute receives the enum's underlying number as its
             ' string value.
-            elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Insert)
+            elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+            elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         ' The document sent has this shape: <root UpdateType="n"><Discount
@@ -263,7 +265,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
         'Save OrderDetailSN data
         elmFieldX = elmRoot.AppendChild(x.CreateElement("SerialNumber"))
@@ -284,9 +286,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", ViewState("OrderID"))
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailSN")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         ' Resetting the edit index before rebinding takes the grid out of edit mode and shows the
         ' saved values.
@@ -322,7 +325,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Delete)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
         'originals 
         elmFieldXOld = elmRoot.AppendChild(x.CreateElement("OLD___SerialNumber"))
@@ -335,9 +338,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", CType(e.Item.FindControl("OrderDetailSN___OrderID___"), TextBox).Text)
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailSN")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         ' A delete may come while another row is in edit mode. Clearing the index stops it
         ' pointing at a shifted row.
@@ -362,7 +366,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Update)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
         'Save OrderDetailColor data
         elmFieldX = elmRoot.AppendChild(x.CreateElement("Color"))
@@ -386,9 +390,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", ViewState("OrderID"))
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailColor")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         dgOrderDetailColor.EditItemIndex = -1
         BindData()
@@ -421,7 +426,7 @@ Public Class OrderDetailForm
 
         x = New XmlDocument
         elmRoot = x.AppendChild(x.CreateElement("root"))
-        elmRoot.SetAttribute("UpdateType", VelreLor.Common.BusinessObject.Common.UpdateType.Delete)
+        elmRoot.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
         'originals 
         elmFieldXOld = elmRoot.AppendChild(x.CreateElement("OLD___LineID"))
@@ -432,9 +437,10 @@ Public Class OrderDetailForm
         elmFieldXOld.SetAttribute("val", CType(e.Item.FindControl("OrderDetailColor___OrderID___"), TextBox).Text)
 
 
-        InitRequestObject()
+        Dim objReq As IRequestObject = Proxy.CreateObjectEx("OrderDetailColor")
+        objReq.ConnectString = Proxy.ConnectString
 
-        mobjReq.Save(x.InnerXml)
+        objReq.Save(x.InnerXml)
 
         dgOrderDetailColor.EditItemIndex = -1
         BindData()

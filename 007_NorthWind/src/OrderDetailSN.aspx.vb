@@ -12,7 +12,7 @@ Public Class OrderDetailSN
     Protected WithEvents PageTool As Global.NorthWind.PageTools
     Protected WithEvents PageTitle As Global.System.Web.UI.WebControls.Literal
     Protected WithEvents cxsSearch As Global.VelreLor.ASPNet.WebControls.CXSearch
-    Protected WithEvents Header As Global.NorthWind.SiteHeader
+    Protected Header As Global.NorthWind.SiteHeader
     Protected WithEvents dgOrderDetailSN As Global.System.Web.UI.WebControls.DataGrid
 
     'This call is required by the Web Form Designer.
@@ -102,7 +102,7 @@ Public Class OrderDetailSN
             End If
 
 
-            If objClass.StartupMode = CXStartupMode.cxSearch Then
+            If objClass.StartupMode = CXStartupMode.spmSearch Then
                 'Initialize the Request Object: Filters can be used to restrict the query
                 InitRequestObject()
                 SearchMode = True
@@ -130,7 +130,7 @@ Public Class OrderDetailSN
 
         'Create the update xml  
         objRoot = CType(objDoc.AppendChild(objDoc.CreateElement("root")), System.Xml.XmlElement)
-        objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxUpdate, String))
+        objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuUpdate, String))
 
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("SerialNumber")), System.Xml.XmlElement)
         ' The new values come from the edit-template text boxes, whose IDs end in "E".
@@ -159,7 +159,7 @@ Public Class OrderDetailSN
         ' The grid is rebound first so that DataSource holds the current view to read the row
         ' from.
         BindData()
-        Dim objRowView As System.Data.DataRowView = CType(dgOrderDetailSN.DataSource, System.Data.DataView).Item(dgOrderDetailSN.EditItemIndex)
+        Dim objRowView As System.Data.DataRowView = CType(dgOrderDetailSN.DataSource, System.Data.DataView).Item(dgOrderDetailSN.EditItemIndex + IIf(dgOrderDetailSN.AllowPaging, dgOrderDetailSN.CurrentPageIndex * dgOrderDetailSN.PageSize, 0))
         ' These are the row's key values before editing. UpdateCommand sends them as the OLD___
         ' values.
         ViewState("SerialNumber") = objRowView.Item("SerialNumber")
@@ -179,7 +179,7 @@ Public Class OrderDetailSN
 
         'Create the update xml  
         objRoot = CType(objDoc.AppendChild(objDoc.CreateElement("root")), System.Xml.XmlElement)
-        objRoot.SetAttribute("UpdateType", CType(Common.BusinessObject.CXUpdateType.cxDelete, String))
+        objRoot.SetAttribute("UpdateType", CType(CXUpdateType.cxuDelete, String))
 
         ' Delete sends only the OLD___ keys, read from the item-template text boxes whose IDs end
         ' in "___".

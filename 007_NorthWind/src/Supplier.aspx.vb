@@ -13,7 +13,7 @@ Public Class Supplier
 
     Protected WithEvents PageTitle As System.Web.UI.WebControls.Literal
     Protected WithEvents cxsSearch As VelreLor.ASPNet.WebControls.CXSearch
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents dgSupplier As System.Web.UI.WebControls.DataGrid
     Protected WithEvents PageTool As PageTools
 
@@ -112,9 +112,9 @@ Public Class Supplier
                 Header.ImageURL = ""
             End If
 
-            ' Read-only startup opens the search panel without loading any rows. Otherwise the
+            ' Search startup opens the search panel without loading any rows. Otherwise the
             ' grid is filled at once.
-            If myLayout.StartupMode = CXStartupMode.ModeReadOnly Then
+            If myLayout.StartupMode = CXStartupMode.spmSearch Then
                 InitRequestObject()
                 SearchMode = True
             Else

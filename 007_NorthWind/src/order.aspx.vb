@@ -73,7 +73,7 @@ Public Class Order
 
     End Function
 
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents PageTool As PageTools
     Protected WithEvents cxsSearch As CXSearch
 
@@ -121,7 +121,7 @@ Public Class Order
                 Header.ImageURL = ""
             End If
             'bind cxsearch xml with CXFilters Object from StartUp Object Definition
-            If objObjectLay.StartupMode = CXStartupMode.umShowSearch Then
+            If objObjectLay.StartupMode = CXStartupMode.spmSearch Then
                 InitRequestObject()
                 SearchMode = True
             Else
@@ -150,13 +150,13 @@ Public Class Order
         ' The row is sent as <root UpdateType=n><Field val=.../>...</root>. The type is written as
         ' the enum's number, not its name.
         xNode = CType(X.AppendChild(X.CreateElement("root")), XmlElement)
-        xNode.SetAttribute("UpdateType", CType(UpdateType.utUpdate, String))
+        xNode.SetAttribute("UpdateType", CType(CXUpdateType.cxuUpdate, String))
         xChild = CType(xNode.AppendChild(X.CreateElement("EmployeeID")), XmlElement)
         xChild.SetAttribute("val", CType(CType(e.Item.FindControl("Order___EmployeeIDE"), DropdownListEx).SelectedValue, String))
         xChild = CType(xNode.AppendChild(X.CreateElement("OrderDate")), XmlElement)
-        xChild.SetAttribute("val", CType(e.Item.FindControl("Order___OrderDateE"), CXCalendar).SelectedDate)
+        xChild.SetAttribute("val", "" & CType(e.Item.FindControl("Order___OrderDateE"), CXCalendar).SelectedDate)
         xChild = CType(xNode.AppendChild(X.CreateElement("RequiredDate")), XmlElement)
-        xChild.SetAttribute("val", CType(e.Item.FindControl("Order___RequiredDateE"), CXCalendar).SelectedDate)
+        xChild.SetAttribute("val", "" & CType(e.Item.FindControl("Order___RequiredDateE"), CXCalendar).SelectedDate)
         xChild = CType(xNode.AppendChild(X.CreateElement("ShipCity")), XmlElement)
         xChild.SetAttribute("val", CType(e.Item.FindControl("Order___ShipCityE"), TextBox).Text)
         xChild = CType(xNode.AppendChild(X.CreateElement("ShipName")), XmlElement)
@@ -199,7 +199,7 @@ Public Class Order
         dgOrder.EditItemIndex = e.Item.ItemIndex
         BindData()
 
-        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex)
+        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex + IIf(dgOrder.AllowPaging, dgOrder.CurrentPageIndex * dgOrder.PageSize, 0))
 
         ' The key is kept in ViewState so the update postback can find it.
         ViewState("OrderID") = rowView("OrderID")
@@ -222,7 +222,7 @@ Public Class Order
         Dim xChild As XmlElement
 
         xNode = CType(X.AppendChild(X.CreateElement("root")), XmlElement)
-        xNode.SetAttribute("UpdateType", CType(UpdateType.utDelete, String))
+        xNode.SetAttribute("UpdateType", CType(CXUpdateType.cxuDelete, String))
         ' A delete sends only the key, read from the row's hidden OrderID box.
         xChild = CType(xNode.AppendChild(X.CreateElement("OLD___OrderID")), XmlElement)
         xChild.SetAttribute("val", CType(e.Item.FindControl("Order___OrderID___"), TextBox).Text)
