@@ -44,7 +44,7 @@ Partial Class frmOrder
     Friend WithEvents txtShipAddress As System.Windows.Forms.TextBox
     Friend WithEvents ShippingDetails__ As System.Windows.Forms.GroupBox
     Friend WithEvents tp__OrderDetail As System.Windows.Forms.TabPage
-    Friend WithEvents gd__OrderDetail As DataGrid
+    Friend WithEvents gd__OrderDetail As VelreLor.Windows.Controls.DataGrid.DataGrid
 #End Region
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -78,7 +78,7 @@ Partial Class frmOrder
         Me.txtShipAddress = New System.Windows.Forms.TextBox
         Me.ShippingDetails__ = New System.Windows.Forms.GroupBox
         Me.pnlMain = New System.Windows.Forms.Panel
-        Me.gd__OrderDetail = New DataGrid
+        Me.gd__OrderDetail = New VelreLor.Windows.Controls.DataGrid.DataGrid
         Me.tp__OrderDetail = New System.Windows.Forms.TabPage
         Me.tabGrid = New System.Windows.Forms.TabControl
         CType(Me.gd__OrderDetail, System.ComponentModel.ISupportInitialize).BeginInit()
