@@ -30,10 +30,6 @@ Public Class frmObjectList
         Me.gdList.FormatGrid()
     End Sub
 
-    Private Sub gdList_RequestParentFormReference(ByRef obj As CXWinFormBase) Handles gdList.RequestParentFormReference
-        obj = Me
-    End Sub
-
 #Region "IDataForm"
 
     Public ReadOnly Property FormAttributes() As CXFormAttributes Implements IDataForm.FormAttributes

@@ -45,8 +45,4 @@ Public Class frmObjectModal
         Me.gdList.FormatGrid()
     End Sub
 
-    Private Sub gdList_RequestParentFormReference(ByRef obj As CXWinFormBase) Handles gdList.RequestParentFormReference
-        obj = Me
-    End Sub
-
 End Class
