@@ -146,6 +146,7 @@ Public Class ToolbarEx
                 ' Set button appearance
                 .IsMainMenu = button.MainMenu
                 .ButtonKey = button.Key
+                .Pushed = CBool(button.Value)
 
                 ' Separators get no image and no tooltip.
                 If Not .Style = ToolBarButtonStyle.Separator Then

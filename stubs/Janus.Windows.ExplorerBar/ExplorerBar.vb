@@ -119,9 +119,11 @@ Public Class ExplorerBar
             End Using
             intTop += HEADER_HEIGHT
             Dim rcItems As New Rectangle(GAP, intTop, intWidth, objGroup.Items.Count * ITEM_HEIGHT)
-            Using objBrush As New SolidBrush(Mix(objGroup.ItemsFormatStyle.BackColor, SystemColors.Control, mobjItemsFormatStyle.Blend))
-                g.FillRectangle(objBrush, rcItems)
-            End Using
+            If rcItems.Height > 0 Then
+                Using objBrush As New Drawing2D.LinearGradientBrush(rcItems, Mix(objGroup.ItemsFormatStyle.BackColor, SystemColors.Control, 0), Mix(objGroup.ItemsFormatStyle.BackColor, SystemColors.Control, mobjItemsFormatStyle.Blend), Drawing2D.LinearGradientMode.Horizontal)
+                    g.FillRectangle(objBrush, rcItems)
+                End Using
+            End If
             For Each objItem As ExplorerBarItem In objGroup.Items
                 DrawLine(g, objItem.ImageIndex, objItem.Text, Font, Mix(objGroup.ItemsFormatStyle.ForeColor, ForeColor, 0), New Rectangle(GAP, intTop, intWidth, ITEM_HEIGHT))
                 intTop += ITEM_HEIGHT

@@ -16,7 +16,7 @@ Public Class FormatStyle
     Public ForeColor As Color = Color.Empty
     Public FontBold As TriState = TriState.Default
     ''' <summary>
-    ''' Share (0 to 1) of the bar's back colour mixed into BackColor.
+    ''' Share (0 to 1) of the bar's back colour mixed into BackColor towards the right end of the items.
     ''' </summary>
     Public Blend As Single = 0
 End Class
