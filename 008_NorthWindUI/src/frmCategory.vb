@@ -40,7 +40,7 @@ Public Class frmCategory
         Me.txtCategoryName.DataBindings.Add("Text", objRow, "CategoryName")
         Me.picPicture_.DataBindings.Clear()
         ' The picture control binds through its Value property, not Text.
-        Me.picPicture_.DataBindings.Add("Value", objRow, "Picture_")
+        Me.picPicture_.DataBindings.Add("Value", objRow, "Picture", True)
 
         ' The grid is initialized with mobjApp before it is given rows.
         Me.gd__Product.Initialize(mobjApp)
@@ -125,7 +125,7 @@ Public Class frmCategory
         ' Grid.  (example: they were on "Products" tab.  Get the "Products" DataGrid to open
         ' the selected product)
         Select Case intTabIndex
-            Case 1
+            Case 0
                 Me.gd__Product.LoadObjectForm()
         End Select
 
@@ -147,7 +147,7 @@ Public Class frmCategory
         ' Grid.  (example: they were on "Products" tab.  Get the "Products" DataGrid to delete
         ' the selected product)
         Select Case intTabIndex
-            Case 1
+            Case 0
                 Me.gd__Product.Delete()
         End Select
     End Sub

@@ -20,9 +20,9 @@ Partial Class frmOrder
         ' shown text; the same holds for ShipVia below.
         cboEmployeeID.DataBindings.Add("SelectedValue", drvCurrent, "EmployeeID")
         dtpOrderDate.DataBindings.Clear()
-        dtpOrderDate.DataBindings.Add("Text", drvCurrent, "OrderDate")
+        dtpOrderDate.DataBindings.Add("ValueEx", drvCurrent, "OrderDate")
         dtpRequiredDate.DataBindings.Clear()
-        dtpRequiredDate.DataBindings.Add("Text", drvCurrent, "RequiredDate")
+        dtpRequiredDate.DataBindings.Add("ValueEx", drvCurrent, "RequiredDate")
         txtShipCity.DataBindings.Clear()
         txtShipCity.DataBindings.Add("Text", drvCurrent, "ShipCity")
         txtShipName.DataBindings.Clear()
@@ -36,7 +36,7 @@ Partial Class frmOrder
         cpfCustomerID.DataBindings.Clear()
         cpfCustomerID.DataBindings.Add("Text", drvCurrent, "CustomerID")
         dtpShippedDate.DataBindings.Clear()
-        dtpShippedDate.DataBindings.Add("Text", drvCurrent, "ShippedDate")
+        dtpShippedDate.DataBindings.Add("ValueEx", drvCurrent, "ShippedDate")
         txtFreight.DataBindings.Clear()
         txtFreight.DataBindings.Add("Text", drvCurrent, "Freight")
         txtShipPostalCode.DataBindings.Clear()
@@ -115,7 +115,6 @@ Partial Class frmOrder
 
         Select Case theTab
             Case 0
-            Case 1
                 gd__OrderDetail.LoadObjectForm()
         End Select
     End Sub
@@ -127,7 +126,6 @@ Partial Class frmOrder
 
         Select Case theTab
             Case 0
-            Case 1
                 gd__OrderDetail.Delete()
         End Select
     End Sub

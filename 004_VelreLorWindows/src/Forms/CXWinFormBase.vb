@@ -4,8 +4,8 @@ Imports VelreLor.Common.UserInterface
 
 Namespace Forms
 ''' <summary>
-''' Base data form. It holds the loaded DataSet and a snapshot taken when editing starts. Any row or
-''' column change in its tables sets the dirty flag.
+''' Base data form. It holds the loaded DataSet and a snapshot taken when editing starts. A row added or
+''' deleted, or a column set to another value, in its tables sets the dirty flag.
 ''' </summary>
 Public Class CXWinFormBase
 
@@ -99,6 +99,7 @@ Public Class CXWinFormBase
                 If mobjDS IsNot Nothing Then
                     For Each objTable In mobjDS.Tables
                         RemoveHandler objTable.RowChanged, AddressOf Me.DataRowChanged
+                        RemoveHandler objTable.RowDeleted, AddressOf Me.DataRowChanged
                         RemoveHandler objTable.ColumnChanged, AddressOf Me.DataColumnChanged
                     Next
                 End If
@@ -109,6 +110,7 @@ Public Class CXWinFormBase
             ' Value must not be Nothing, since its Tables are walked here.
             For Each objTable In mobjDS.Tables
                 AddHandler objTable.RowChanged, AddressOf Me.DataRowChanged
+                AddHandler objTable.RowDeleted, AddressOf Me.DataRowChanged
                 AddHandler objTable.ColumnChanged, AddressOf Me.DataColumnChanged
             Next
             ' Handlers are attached before binding, so data changed during DataBind also marks the
@@ -154,10 +156,20 @@ Public Class CXWinFormBase
     End Sub
 
     Protected Sub DataRowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
-        SetDirty(True)
+        ' A changed row has marked the form dirty already through the columns that changed.
+        If e.Action <> DataRowAction.Change Then SetDirty(True)
     End Sub
 
     Private Sub DataColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
+        ' Bindings write each control's value back when the control is validated. A value equal
+        ' to the one the row holds, or an empty text for a null, changes nothing; nor does a value
+        ' for a row outside the table, which marks the form dirty when it is added.
+        Dim objOld As Object
+        If e.Row.RowState = DataRowState.Detached Then Exit Sub
+        If e.Row.HasVersion(DataRowVersion.Proposed) Then
+            objOld = e.Row(e.Column, DataRowVersion.Current)
+            If objOld.Equals(e.ProposedValue) OrElse (IsDBNull(objOld) AndAlso "".Equals(e.ProposedValue)) Then Exit Sub
+        End If
         SetDirty(True)
     End Sub
 
@@ -179,6 +191,9 @@ Public Class CXWinFormBase
             objReq.ConnectString = mobjApp.ConnectString
             ' Only changed rows are sent. The dirty flag is cleared only when Save does not throw.
             objReq.Save(DataSource.GetChanges)
+            ' The saved rows are the rows a later save or Cancel starts from.
+            DataSource.AcceptChanges()
+            If Editable Then mobjDSBuf = DataSource.Copy
             SetDirty(False)
         Catch ex As Exception
             MsgBox(ex.Message)
