@@ -252,6 +252,9 @@ Inherits CXWinFormBase
 
                 ' Format runs only after the refresh has filled the data.
                 RefreshData(True)
+                If DataSource.Tables.Count > 0 Then
+                    mintFormAttributes = mintFormAttributes Or CXFormAttributes.faHasChildForms
+                End If
                 Format()
             Catch ex As Exception
                 MsgBox(ex.Message)
