@@ -65,6 +65,9 @@ Public Class DataGrid
     ''' as text.
     ''' </summary>
     Public Sub FindGridRow(ByVal ColName As String, ByVal value As Object) Implements IGrid.FindGridRow
+        ' The grid takes a new current row only once its window exists, so a list that is not
+        ' shown yet gets its window first.
+        If Not IsHandleCreated Then CreateHandle()
         For intRow As Integer = 0 To Rows.Count - 1
             If CType(Rows.List(intRow), DataRowView).Item(ColName) & "" = value & "" Then
                 Rows.Position = intRow

@@ -172,13 +172,11 @@ Public Class WinLibTests
         f.Controls.Add(g)
         g.Initialize(app)
         g.DataSource = f.Data.Tables(0).DefaultView
-        f.Show()
         g.FindGridRow("ProductID", 6)
         g.LoadObjectForm()
         Assert.Equal({"Product", "<ROOT><ProductID>6</ProductID></ROOT>", f}, app.Loaded)
         g.Delete()
         Assert.Equal(DataRowState.Deleted, f.Data.Tables(0).Rows(1).RowState)
-        f.Hide()
     End Sub
 
     <Fact>

@@ -76,6 +76,8 @@ Public Class CXPromptForm
 
     Private Sub cmdPrompt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPrompt.Click
         Dim vntReturn(1) As Object
+        ' The list opens on the row of the value shown.
+        vntReturn(0) = Text
         If mobjApp.CallPromptForm(mstrObjectName, mstrFieldName, mstrDisplayName, vntReturn) Then
             Text = vntReturn(0) & ""
             ' The picked value goes into the bound record at once, not only when focus leaves.
