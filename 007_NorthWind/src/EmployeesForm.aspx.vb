@@ -30,7 +30,7 @@ Public Class EmployeesForm
 
     Protected WithEvents Employees___EmployeeIDX As System.Web.UI.WebControls.Label
     Protected WithEvents Employees___LastNameX As System.Web.UI.WebControls.TextBox
-    Protected WithEvents Header As Global.NorthWind.SiteHeader
+    Protected Header As Global.NorthWind.SiteHeader
     Protected WithEvents Employees___FirstNameX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Employees___TitleX As System.Web.UI.WebControls.TextBox
     Protected WithEvents Employees___TitleOfCourtesyX As System.Web.UI.WebControls.TextBox
@@ -235,7 +235,7 @@ Public Class EmployeesForm
         objNode = objRootNode.AppendChild(objDoc.CreateElement("HireDate"))
         ' HireDate comes from the calendar control, while BirthDate is sent as whatever text was
         ' typed.
-        objNode.SetAttribute("val", CType(Me.Employees___HireDateX.SelectedDate, String))
+        objNode.SetAttribute("val", "" & Me.Employees___HireDateX.SelectedDate)
         objNode = objRootNode.AppendChild(objDoc.CreateElement("Address"))
         objNode.SetAttribute("val", Me.Employees___AddressX.Text)
         objNode = objRootNode.AppendChild(objDoc.CreateElement("City"))

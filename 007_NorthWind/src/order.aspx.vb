@@ -73,7 +73,7 @@ Public Class Order
 
     End Function
 
-    Protected WithEvents Header As SiteHeader
+    Protected Header As SiteHeader
     Protected WithEvents PageTool As PageTools
     Protected WithEvents cxsSearch As CXSearch
 
@@ -154,9 +154,9 @@ Public Class Order
         xChild = CType(xNode.AppendChild(X.CreateElement("EmployeeID")), XmlElement)
         xChild.SetAttribute("val", CType(CType(e.Item.FindControl("Order___EmployeeIDE"), DropdownListEx).SelectedValue, String))
         xChild = CType(xNode.AppendChild(X.CreateElement("OrderDate")), XmlElement)
-        xChild.SetAttribute("val", CType(e.Item.FindControl("Order___OrderDateE"), CXCalendar).SelectedDate)
+        xChild.SetAttribute("val", "" & CType(e.Item.FindControl("Order___OrderDateE"), CXCalendar).SelectedDate)
         xChild = CType(xNode.AppendChild(X.CreateElement("RequiredDate")), XmlElement)
-        xChild.SetAttribute("val", CType(e.Item.FindControl("Order___RequiredDateE"), CXCalendar).SelectedDate)
+        xChild.SetAttribute("val", "" & CType(e.Item.FindControl("Order___RequiredDateE"), CXCalendar).SelectedDate)
         xChild = CType(xNode.AppendChild(X.CreateElement("ShipCity")), XmlElement)
         xChild.SetAttribute("val", CType(e.Item.FindControl("Order___ShipCityE"), TextBox).Text)
         xChild = CType(xNode.AppendChild(X.CreateElement("ShipName")), XmlElement)
@@ -199,7 +199,7 @@ Public Class Order
         dgOrder.EditItemIndex = e.Item.ItemIndex
         BindData()
 
-        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex)
+        rowView = CType(dgOrder.DataSource, DataView)(dgOrder.EditItemIndex + IIf(dgOrder.AllowPaging, dgOrder.CurrentPageIndex * dgOrder.PageSize, 0))
 
         ' The key is kept in ViewState so the update postback can find it.
         ViewState("OrderID") = rowView("OrderID")
