@@ -1,0 +1,74 @@
+Imports NorthWindUI
+Imports VelreLor.Common.UserInterface
+Imports VelreLor.Common.BusinessObject.BaseClass
+Imports VelreLor.Windows.Forms
+
+' The Windows Forms program NorthWindUI as the README starts it (P2, W1, W3), and the names
+' frmMain joins its request classes and forms by. Needs a display and xdotool.
+Public Class WinUITests
+
+    Private Shared Function XDoTool(ByVal strArgs As String) As String
+        Dim objInfo As New ProcessStartInfo("xdotool", strArgs)
+        objInfo.UseShellExecute = False
+        objInfo.RedirectStandardOutput = True
+        Using objProcess As Process = Process.Start(objInfo)
+            XDoTool = objProcess.StandardOutput.ReadToEnd.Trim
+            objProcess.WaitForExit()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Waits up to 20 seconds for more than intBefore windows named strName; returns the last one's id.
+    ''' </summary>
+    Private Shared Function WaitWindow(ByVal strName As String, ByVal objProcess As Process, Optional ByVal intBefore As Integer = 0) As String
+        For intTry As Integer = 1 To 40
+            Dim strIds() As String = XDoTool("search --name ""^" & strName & "$""").Split(CChar(vbLf))
+            If strIds(0) <> "" And strIds.Length > intBefore Then Return strIds(strIds.Length - 1)
+            If objProcess.HasExited Then Return ""
+            Threading.Thread.Sleep(500)
+        Next
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub ProgramStartsAndASwitchboardEntryOpensItsList()
+        ' frmMain_Load finds ui/NorthWind.xml and Data/nwind.mdb above the program's folder; when it
+        ' throws, Mono ends the program.
+        Dim objInfo As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NorthWindUI.exe") & """")
+        objInfo.UseShellExecute = False
+        objInfo.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using objProcess As Process = Process.Start(objInfo)
+            Try
+                ' The title comes from the layout and the string table.
+                Assert.NotEqual("", WaitWindow("NorthWind", objProcess))
+                Dim strBar As String = WaitWindow("ExplorerBar1", objProcess)
+                Dim strIds As String = XDoTool("search --name ""^Customers$""")
+                ' Customer is the first entry of the second group (Sales), under three Products entries.
+                XDoTool("mousemove --window " & strBar & " 40 142 click 1")
+                ' The list is titled from the layout only after its rows have loaded.
+                Assert.NotEqual("", WaitWindow("Customers", objProcess, If(strIds = "", 0, strIds.Split(CChar(vbLf)).Length)))
+                Assert.False(objProcess.HasExited)
+            Finally
+                If Not objProcess.HasExited Then objProcess.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryLayoutObjectHasARequestClassAndAForm()
+        Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim objLayout As New CXLayoutFile
+        Do Until IO.Directory.Exists(IO.Path.Combine(strDir, "ui"))
+            strDir = IO.Path.GetDirectoryName(strDir.TrimEnd("/"c))
+        Loop
+        objLayout.LoadLayout(IO.Path.Combine(strDir, "ui/NorthWind.xml"))
+        Using f As New frmMain
+            For Each de As DictionaryEntry In objLayout.CXObjectLays
+                Dim strName As String = CType(de.Value, CXObjectLay).Name
+                Assert.IsAssignableFrom(Of IRequestObject)(f.CreateObjectEx(strName))
+                Assert.True(GetType(CXDataForm).IsAssignableFrom(GetType(frmMain).Assembly.GetType(f.ApplicationName & "UI.frm" & strName)), strName)
+            Next
+        End Using
+    End Sub
+
+End Class
