@@ -55,13 +55,13 @@ Public Class frmCustomer
         Me.txtRegion.DataBindings.Clear()
         Me.txtRegion.DataBindings.Add("Text", drCurrent, "Region")
         Me.mskPhone2.DataBindings.Clear()
-        Me.mskPhone2.DataBindings.Add("Text", drCurrent, "Phone2")
+        Me.mskPhone2.DataBindings.Add("Text", drCurrent, "Phone 2")
         Me.mskFax2.DataBindings.Clear()
-        Me.mskFax2.DataBindings.Add("Text", drCurrent, "Fax2")
+        Me.mskFax2.DataBindings.Add("Text", drCurrent, "Fax 2")
         Me.mskCellPhone.DataBindings.Clear()
-        Me.mskCellPhone.DataBindings.Add("Text", drCurrent, "CellPhone")
+        Me.mskCellPhone.DataBindings.Add("Text", drCurrent, "Cell Phone")
         Me.mskCellPhone2.DataBindings.Clear()
-        Me.mskCellPhone2.DataBindings.Add("Text", drCurrent, "CellPhone2")
+        Me.mskCellPhone2.DataBindings.Add("Text", drCurrent, "Cell Phone 2")
     End Sub
 
     ''' <summary>

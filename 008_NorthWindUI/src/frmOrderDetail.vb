@@ -35,9 +35,7 @@ Partial Public Class frmOrderDetail
         Me.txtOrderID.DataBindings.Clear()
         Me.txtOrderID.DataBindings.Add("Text", drv, "OrderID")
         Me.cboProductID.DataBindings.Clear()
-        ' In DropDownList style, the Text binding only shows a ProductID that matches an item
-        ' in the list.
-        Me.cboProductID.DataBindings.Add("Text", drv, "ProductID")
+        Me.cboProductID.DataBindings.Add("SelectedValue", drv, "ProductID")
         Me.txtQuantity.DataBindings.Clear()
         Me.txtQuantity.DataBindings.Add("Text", drv, "Quantity")
         Me.txtUnitPrice.DataBindings.Clear()

@@ -45,7 +45,7 @@ Public Class frmProduct
 
         '.Discontinued
         Me.chkDiscontinued.DataBindings.Clear()
-        Me.chkDiscontinued.DataBindings.Add("Text", CurrRow, "Discontinued")
+        Me.chkDiscontinued.DataBindings.Add("Checked", CurrRow, "Discontinued")
 
         '.ProductID
         Me.txtProductID.DataBindings.Clear()
@@ -65,7 +65,7 @@ Public Class frmProduct
 
         '.SupplierID
         Me.cboSupplierID.DataBindings.Clear()
-        Me.cboSupplierID.DataBindings.Add("Text", CurrRow, "SupplierID")
+        Me.cboSupplierID.DataBindings.Add("SelectedValue", CurrRow, "SupplierID")
 
         '.UnitPrice
         Me.txtUnitPrice.DataBindings.Clear()

@@ -99,7 +99,7 @@ Public Class CXWinFormBase
                 If mobjDS IsNot Nothing Then
                     For Each objTable In mobjDS.Tables
                         RemoveHandler objTable.RowChanged, AddressOf Me.DataRowChanged
-                        RemoveHandler objTable.ColumnChanged, AddressOf Me.DataColumnChanged
+                        RemoveHandler objTable.ColumnChanging, AddressOf Me.DataColumnChanged
                     Next
                 End If
             Catch
@@ -109,7 +109,7 @@ Public Class CXWinFormBase
             ' Value must not be Nothing, since its Tables are walked here.
             For Each objTable In mobjDS.Tables
                 AddHandler objTable.RowChanged, AddressOf Me.DataRowChanged
-                AddHandler objTable.ColumnChanged, AddressOf Me.DataColumnChanged
+                AddHandler objTable.ColumnChanging, AddressOf Me.DataColumnChanged
             Next
             ' Handlers are attached before binding, so data changed during DataBind also marks the
             ' form dirty.
@@ -153,12 +153,19 @@ Public Class CXWinFormBase
         End If
     End Sub
 
+    ''' <summary>
+    ''' A row added or deleted makes the form dirty; a changed row does so through its columns.
+    ''' </summary>
     Protected Sub DataRowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
-        SetDirty(True)
+        If e.Action <> DataRowAction.Change Then SetDirty(True)
     End Sub
 
+    ''' <summary>
+    ''' Only a new value makes the form dirty: Mono's bindings write every control's value back
+    ''' when the form closes.
+    ''' </summary>
     Private Sub DataColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
-        SetDirty(True)
+        If Not Object.Equals(e.Row(e.Column), e.ProposedValue) Then SetDirty(True)
     End Sub
 
     Protected Sub SetDirty(ByVal DirtyStatus As Boolean)
