@@ -199,6 +199,8 @@ Public Class frmMain
             End If
             If TypeOf objUI Is VelreLor.Windows.Forms.CXMdiChildForm Then
                 CType(objUI, VelreLor.Windows.Forms.CXMdiChildForm).MdiParent = Me
+                ' Mono raises no MdiChildActivate when a child closes, so the toolbar follows on Closed.
+                AddHandler CType(objUI, VelreLor.Windows.Forms.CXMdiChildForm).Closed, AddressOf frmMain_MdiChildActivate
                 CType(objUI, VelreLor.Windows.Forms.CXMdiChildForm).Caller = GridCaller
                 CType(objUI, VelreLor.Windows.Forms.CXMdiChildForm).Show()
             Else
@@ -263,6 +265,7 @@ Public Class frmMain
             Next
             frmList.Initialize(Me, strObjectName)
             frmList.MdiParent = Me
+            AddHandler frmList.Closed, AddressOf frmMain_MdiChildActivate
             frmList.Show()
         End If
     End Sub
