@@ -40,7 +40,8 @@ Public Class frmCategory
         Me.txtCategoryName.DataBindings.Add("Text", objRow, "CategoryName")
         Me.picPicture_.DataBindings.Clear()
         ' The picture control binds through its Value property, not Text.
-        Me.picPicture_.DataBindings.Add("Value", objRow, "Picture_")
+        ' The picture writes its own changes to the row, so the binding only shows the column.
+        Me.picPicture_.DataBindings.Add("Value", objRow, "Picture", False, DataSourceUpdateMode.Never)
 
         ' The grid is initialized with mobjApp before it is given rows.
         Me.gd__Product.Initialize(mobjApp)

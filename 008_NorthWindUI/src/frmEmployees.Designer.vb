@@ -34,9 +34,9 @@
     Friend WithEvents txtTitleOfCourtesy As System.Windows.Forms.TextBox
     Friend WithEvents lblTitleOfCourtesy As System.Windows.Forms.Label
     Friend WithEvents tpGeneral__ As System.Windows.Forms.TabPage
-    Friend WithEvents dtpBirthDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpBirthDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents lblBirthDate As System.Windows.Forms.Label
-    Friend WithEvents dtpHireDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpHireDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents tpOther___ As System.Windows.Forms.TabPage
     Friend WithEvents lblHireDate As System.Windows.Forms.Label
     Friend WithEvents tabMain As System.Windows.Forms.TabControl
@@ -70,9 +70,9 @@
         Me.lblTitle = New System.Windows.Forms.Label
         Me.txtTitleOfCourtesy = New System.Windows.Forms.TextBox
         Me.lblTitleOfCourtesy = New System.Windows.Forms.Label
-        Me.dtpBirthDate = New System.Windows.Forms.DateTimePicker
+        Me.dtpBirthDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblBirthDate = New System.Windows.Forms.Label
-        Me.dtpHireDate = New System.Windows.Forms.DateTimePicker
+        Me.dtpHireDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblHireDate = New System.Windows.Forms.Label
         Me.txtAddress = New System.Windows.Forms.TextBox
         Me.lblAddress = New System.Windows.Forms.Label

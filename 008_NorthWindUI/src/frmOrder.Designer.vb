@@ -17,9 +17,9 @@ Partial Class frmOrder
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
     Friend WithEvents cboEmployeeID As System.Windows.Forms.ComboBox
-    Friend WithEvents dtpOrderDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpOrderDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents lblOrderDate As System.Windows.Forms.Label
-    Friend WithEvents dtpRequiredDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpRequiredDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents lblRequiredDate As System.Windows.Forms.Label
     Friend WithEvents txtShipCity As System.Windows.Forms.TextBox
     Friend WithEvents lblEmployeeID As System.Windows.Forms.Label
@@ -33,7 +33,7 @@ Partial Class frmOrder
     Friend WithEvents txtOrderID As System.Windows.Forms.TextBox
     Friend WithEvents lblOrderID As System.Windows.Forms.Label
     Friend WithEvents cpfCustomerID As VelreLor.Windows.Controls.CXPromptForm
-    Friend WithEvents dtpShippedDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpShippedDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents pnlMain As System.Windows.Forms.Panel
     Friend WithEvents lblShippedDate As System.Windows.Forms.Label
     Friend WithEvents CustomerID As VelreLor.Windows.Controls.CXCaption
@@ -54,9 +54,9 @@ Partial Class frmOrder
 
         Me.cboEmployeeID = New System.Windows.Forms.ComboBox
         Me.lblEmployeeID = New System.Windows.Forms.Label
-        Me.dtpOrderDate = New System.Windows.Forms.DateTimePicker
+        Me.dtpOrderDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblOrderDate = New System.Windows.Forms.Label
-        Me.dtpRequiredDate = New System.Windows.Forms.DateTimePicker
+        Me.dtpRequiredDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblRequiredDate = New System.Windows.Forms.Label
         Me.txtShipCity = New System.Windows.Forms.TextBox
         Me.txtShipName = New System.Windows.Forms.TextBox
@@ -69,7 +69,7 @@ Partial Class frmOrder
         Me.lblOrderID = New System.Windows.Forms.Label
         Me.cpfCustomerID = New VelreLor.Windows.Controls.CXPromptForm
         Me.CustomerID = New VelreLor.Windows.Controls.CXCaption
-        Me.dtpShippedDate = New System.Windows.Forms.DateTimePicker
+        Me.dtpShippedDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblShippedDate = New System.Windows.Forms.Label
         Me.txtFreight = New System.Windows.Forms.TextBox
         Me.lblFreight = New System.Windows.Forms.Label

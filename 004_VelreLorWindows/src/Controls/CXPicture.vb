@@ -17,7 +17,7 @@ Public Class CXPicture
     End Sub
 
     <System.ComponentModel.Browsable(False), System.ComponentModel.Bindable(True)> _
-    Public Property Value() As Byte()
+    Public Property Value() As Object
         Get
             Dim ms As MemoryStream
             Dim bm As System.Drawing.Bitmap
@@ -35,14 +35,14 @@ Public Class CXPicture
             Catch
             End Try
         End Get
-        Set(ByVal Value As Byte())
+        Set(ByVal Value As Object)
             Dim ms As MemoryStream
             Dim bm As System.Drawing.Bitmap
 
-            ' Bytes that are not a readable image make the Bitmap constructor throw, and the catch
-            ' leaves the picture and the record unchanged.
+            ' Bytes that are not a readable image, or DBNull, make the stream or Bitmap constructor
+            ' throw, and the catch leaves the picture and the record unchanged.
             Try
-                ms = New MemoryStream(Value)
+                ms = New MemoryStream(CType(Value, Byte()))
                 bm = New System.Drawing.Bitmap(ms)
 
                 With PictureBox1
