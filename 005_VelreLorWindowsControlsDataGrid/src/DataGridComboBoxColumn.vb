@@ -261,7 +261,7 @@ Public Class DataGridComboBoxColumn
         Me.PaintText(g, Bounds, text, AlignToRight, RowNum)
     End Sub
 
-    Protected Overloads Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, _
+    Protected Overloads Overrides Sub Paint(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Source As CurrencyManager, ByVal RowNum As Integer, ByVal BackBrush As Brush, _
     ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
         Dim text As String = GetLookupText(GetColumnValueAtRow(Source, RowNum))
         Me.PaintText(g, Bounds, text, BackBrush, ForeBrush, AlignToRight)
