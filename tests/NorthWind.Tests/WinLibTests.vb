@@ -148,6 +148,32 @@ Public Class WinLibTests
     End Sub
 
     <Fact>
+    Public Sub SavedFilterOpensAgain()
+        Dim f As New frmSearch
+        f.Initialize(New TestApp, "Product", New CXFilters)
+        f.Show()
+        f.Controls("pnlMain").Controls(0).Controls(2).Text = "7"
+        ' frmSave and frmOpen are modal: a timer answers them with their OK buttons.
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each dlg As Form In New ArrayList(Application.OpenForms)
+                                     If dlg.Text = "Save Filter" Then dlg.Controls(1).Text = "Seven"
+                                     If dlg IsNot f Then CType(dlg.AcceptButton, Button).PerformClick()
+                                 Next
+                             End Sub
+        tmr.Start()
+        Dim tb As ToolBar = CType(f.Controls("tbMain"), ToolBar)
+        For Each intButton As Integer In {4, 0, 2}
+            GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tb, {New ToolBarButtonClickEventArgs(tb.Buttons(intButton))})
+            If intButton = 0 Then Assert.Equal("", f.Controls("pnlMain").Controls(0).Controls(2).Text)
+        Next
+        tmr.Stop()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\VelreLorGenerated\WinLibTests")
+        Assert.Equal("7", f.Controls("pnlMain").Controls(0).Controls(2).Text)
+        f.Hide()
+    End Sub
+
+    <Fact>
     Public Sub GridFormatsItsColumnsFromTheLayout()
         Dim f As frmProduct = NewForm()
         Dim g As New VelreLor.Windows.Controls.DataGrid.DataGrid
