@@ -40,8 +40,11 @@ Public Class WinUITests
         Using objProcess As Process = Process.Start(objInfo)
             Try
                 ' The title comes from the layout and the string table.
-                Assert.NotEqual("", WaitWindow("NorthWind", objProcess))
+                Dim strMain As String = WaitWindow("NorthWind", objProcess)
+                Assert.NotEqual("", strMain)
                 Dim strBar As String = WaitWindow("ExplorerBar1", objProcess)
+                ' Other tests' windows may lie over it.
+                XDoTool("windowraise " & strMain)
                 Dim strIds As String = XDoTool("search --name ""^Customers$""")
                 ' Customer is the first entry of the second group (Sales), under three Products entries.
                 XDoTool("mousemove --window " & strBar & " 40 142 click 1")
@@ -49,7 +52,10 @@ Public Class WinUITests
                 Assert.NotEqual("", WaitWindow("Customers", objProcess, If(strIds = "", 0, strIds.Split(CChar(vbLf)).Length)))
                 Assert.False(objProcess.HasExited)
             Finally
-                If Not objProcess.HasExited Then objProcess.Kill()
+                Try
+                    objProcess.Kill()
+                Catch
+                End Try
             End Try
         End Using
     End Sub
