@@ -126,7 +126,7 @@ Public Class frmCategory
         ' Grid.  (example: they were on "Products" tab.  Get the "Products" DataGrid to open
         ' the selected product)
         Select Case intTabIndex
-            Case 1
+            Case 0
                 Me.gd__Product.LoadObjectForm()
         End Select
 
@@ -148,7 +148,7 @@ Public Class frmCategory
         ' Grid.  (example: they were on "Products" tab.  Get the "Products" DataGrid to delete
         ' the selected product)
         Select Case intTabIndex
-            Case 1
+            Case 0
                 Me.gd__Product.Delete()
         End Select
     End Sub

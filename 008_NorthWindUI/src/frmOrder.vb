@@ -115,7 +115,6 @@ Partial Class frmOrder
 
         Select Case theTab
             Case 0
-            Case 1
                 gd__OrderDetail.LoadObjectForm()
         End Select
     End Sub
@@ -127,7 +126,6 @@ Partial Class frmOrder
 
         Select Case theTab
             Case 0
-            Case 1
                 gd__OrderDetail.Delete()
         End Select
     End Sub

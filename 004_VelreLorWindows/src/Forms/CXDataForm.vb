@@ -210,7 +210,7 @@ Inherits CXWinFormBase
         End If
         mlngPos = lngPos
         DataSource = objDS
-        If objDS.Tables.Count > 0 Then
+        If objDS.Tables.Count > 1 Then
             mintFormAttributes = mintFormAttributes Or CXFormAttributes.faHasChildForms
         End If
 
@@ -252,6 +252,7 @@ Inherits CXWinFormBase
 
                 ' Format runs only after the refresh has filled the data.
                 RefreshData(True)
+                If DataSource.Tables.Count > 1 Then mintFormAttributes = mintFormAttributes Or CXFormAttributes.faHasChildForms
                 Format()
             Catch ex As Exception
                 MsgBox(ex.Message)

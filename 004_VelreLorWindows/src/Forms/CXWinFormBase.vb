@@ -99,6 +99,7 @@ Public Class CXWinFormBase
                 If mobjDS IsNot Nothing Then
                     For Each objTable In mobjDS.Tables
                         RemoveHandler objTable.RowChanged, AddressOf Me.DataRowChanged
+                        RemoveHandler objTable.RowDeleted, AddressOf Me.DataRowChanged
                         RemoveHandler objTable.ColumnChanging, AddressOf Me.DataColumnChanged
                     Next
                 End If
@@ -109,6 +110,7 @@ Public Class CXWinFormBase
             ' Value must not be Nothing, since its Tables are walked here.
             For Each objTable In mobjDS.Tables
                 AddHandler objTable.RowChanged, AddressOf Me.DataRowChanged
+                AddHandler objTable.RowDeleted, AddressOf Me.DataRowChanged
                 AddHandler objTable.ColumnChanging, AddressOf Me.DataColumnChanged
             Next
             ' Handlers are attached before binding, so data changed during DataBind also marks the
