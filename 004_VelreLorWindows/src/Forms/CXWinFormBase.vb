@@ -186,8 +186,10 @@ Public Class CXWinFormBase
         Dim objReq As IRequestObject = ReqObject()
         Try
             objReq.ConnectString = mobjApp.ConnectString
-            ' Only changed rows are sent. The dirty flag is cleared only when Save does not throw.
+            ' Only changed rows are sent, and once saved they count as unchanged. The dirty flag is
+            ' cleared only when Save does not throw.
             objReq.Save(DataSource.GetChanges)
+            DataSource.AcceptChanges()
             SetDirty(False)
         Catch ex As Exception
             MsgBox(ex.Message)
