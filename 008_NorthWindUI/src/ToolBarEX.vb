@@ -204,6 +204,7 @@ Public Class ToolbarEx
                     If objSearchForm.ShowDialog() = DialogResult.OK Then
                         objForm.ReqObject().Filters = objSearchForm.GetFilters()
                         objForm.RefreshData(True)
+                        Me.UpdateNavigationStatus()
                     End If
                 Case "First"
                     IDataFormInterface(mobjForm).Navigate(CXRecordNavigation.rnFirst, 0)
@@ -235,6 +236,7 @@ Public Class ToolbarEx
                     mobjForm.Close()
                 Case "Refresh"
                     mobjForm.RefreshData(False)
+                    Me.UpdateNavigationStatus()
                 Case "Delete"
                     IDataFormInterface(mobjForm).Delete()
                 ' Form and EditRow both open the child editor.
