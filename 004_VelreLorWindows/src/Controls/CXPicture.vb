@@ -105,10 +105,10 @@ Public Class CXPicture
                 ClearImage()
             Case "Cut"
                 'Cut picture
-                Clipboard.SetDataObject(PictureBox1.Image, False)
+                Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
                 ClearImage()
             Case "Copy"
-                Clipboard.SetDataObject(PictureBox1.Image, False)
+                Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
             Case "Paste"
                 PasteImage()
         End Select
@@ -132,10 +132,10 @@ Public Class CXPicture
         dobj = Clipboard.GetDataObject
 
         Try
-            If dobj.GetDataPresent(DataFormats.Bitmap) Then
+            If dobj.GetDataPresent(GetType(Bitmap)) Then
 
                 'Create bitmap using clipboard data
-                bm = New Bitmap(CType(dobj.GetData(DataFormats.Bitmap), Bitmap))
+                bm = New Bitmap(CType(dobj.GetData(GetType(Bitmap)), Bitmap))
 
                 'Save it for databinding
                 ms = New MemoryStream
