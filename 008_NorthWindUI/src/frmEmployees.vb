@@ -65,7 +65,8 @@ Public Class frmEmployees
         txtExtension.DataBindings.Clear()
         txtExtension.DataBindings.Add("Text", drvRow, "Extension")
         picPhoto.DataBindings.Clear()
-        picPhoto.DataBindings.Add("Value", drvRow, "Photo", True)
+        ' The picture writes its own changes to the row, so the binding only shows the column.
+        picPhoto.DataBindings.Add("Value", drvRow, "Photo", False, DataSourceUpdateMode.Never)
         txtNotes.DataBindings.Clear()
         txtNotes.DataBindings.Add("Text", drvRow, "Notes")
         lstReportsTo.DataBindings.Clear()
