@@ -190,6 +190,8 @@ Public Class CXWinFormBase
             ' cleared only when Save does not throw.
             objReq.Save(DataSource.GetChanges)
             DataSource.AcceptChanges()
+            ' Cancel goes back to the saved rows from now on.
+            If Editable Then mobjDSBuf = DataSource.Copy
             SetDirty(False)
         Catch ex As Exception
             MsgBox(ex.Message)
