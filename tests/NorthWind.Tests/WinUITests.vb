@@ -77,4 +77,26 @@ Public Class WinUITests
         End Using
     End Sub
 
+    Private Class frmRows
+        Inherits CXMdiChildForm
+        Public Overrides ReadOnly Property ObjectName As String = "Product"
+    End Class
+
+    <Fact>
+    Public Sub OnlyANewValueOrADeletedRowMakesARecordFormDirty()
+        Dim ds As New DataSet
+        ds.Tables.Add("Product").Columns.Add("ProductID", GetType(Integer))
+        ds.Tables(0).Rows.Add(1)
+        ds.Tables(0).Rows.Add(2)
+        ds.AcceptChanges()
+        Using f As New frmRows
+            f.Initialize(New WinLibTests.TestApp, ds, 0, Nothing)
+            ' Mono's bindings write every control's value back when a form closes.
+            ds.Tables(0).Rows(0)("ProductID") = 1
+            Assert.False(f.IsDirty)
+            ds.Tables(0).Rows(1).Delete()
+            Assert.True(f.IsDirty)
+        End Using
+    End Sub
+
 End Class
