@@ -91,4 +91,11 @@ Public Class frmObjectList
 
 #End Region
 
+    ''' <summary>
+    ''' A double-click on a row opens its form, as the Form button does.
+    ''' </summary>
+    Private Sub gdList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gdList.DoubleClick
+        EditChild()
+    End Sub
+
 End Class

@@ -76,5 +76,13 @@ Partial Public Class frmOrderDetail
         Me.gd__OrderDetailColor.FormatGrid()
 
     End Sub
+
+    ''' <summary>
+    ''' The toolbar acts on MDI children only, so the dialog opens the form of a child row itself
+    ''' when the row is double-clicked; the Delete key deletes the selected rows of either grid.
+    ''' </summary>
+    Private Sub gdChild_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gd__OrderDetailSN.DoubleClick, gd__OrderDetailColor.DoubleClick
+        CType(sender, VelreLor.Windows.Controls.DataGrid.DataGrid).LoadObjectForm()
+    End Sub
 #End Region
 End Class
