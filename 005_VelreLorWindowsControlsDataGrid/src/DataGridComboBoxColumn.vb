@@ -12,6 +12,8 @@ Public Class DataGridComboBoxColumn
     Public Sub New()
         mobjCombo = New DataGridComboBox()
         mobjCombo.Visible = False
+        ' The list is filled from DataSource as soon as it is set, before the grid takes the box.
+        mobjCombo.BindingContext = New BindingContext()
     End Sub
 
     Public Property DataSource() As Object

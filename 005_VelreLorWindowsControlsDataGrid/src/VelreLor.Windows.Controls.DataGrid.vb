@@ -84,7 +84,7 @@ Public Class DataGridImageColumn
     ''' NewVal is written back only while mblnChanged is True, so bytes from a cancelled dialog
     ''' or failed load are never committed.
     ''' </summary>
-    Private NewVal As Byte()
+    Private NewVal As Object
     Private mblnChanged As Boolean = False
     ''' <summary>
     ''' A zero width means "size from the stored image". See GetPreferredSize and
@@ -458,6 +458,9 @@ Public Class DataGridImageColumn
             Case 0
                 SelectImage()
             Case 1
+                ' Clear writes a database null when the edit is committed.
+                Me.NewVal = System.Convert.DBNull
+                mblnChanged = True
         End Select
     End Sub 'mobjTB_ButtonClick
 

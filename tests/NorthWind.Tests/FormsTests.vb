@@ -55,7 +55,14 @@ Public Class FormsTests
                 fo.Tag = "answered"
                 If fo.GetType.Name = "MessageBoxForm" Then Messages.Add(CStr(fo.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(fo)))
                 Dim act As Action(Of Form) = Answers.Dequeue
-                fo.BeginInvoke(Sub() act(fo))
+                fo.BeginInvoke(Sub()
+                                   Try
+                                       act(fo)
+                                   Catch ex As Exception
+                                       Console.Error.WriteLine(ex.ToString)
+                                       Environment.Exit(1)
+                                   End Try
+                               End Sub)
             End If
         Next
     End Sub
@@ -73,28 +80,36 @@ Public Class FormsTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Opens an object's list from the switchboard and its first row's form.</summary>
-    Private Shared Function OpenForm(ByVal strObject As String) As Form
+    ''' <summary>Opens an object's list from the switchboard.</summary>
+    Private Shared Function OpenList(ByVal strObject As String) As Form
         GetType(frmMain).GetMethod("tvSW_LoadObject", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {strObject})
+        Return F.ActiveMdiChild
+    End Function
+
+    ''' <summary>Opens an object's list and its first row's form.</summary>
+    Private Shared Function OpenForm(ByVal strObject As String) As Form
+        OpenList(strObject)
         Tool("Form")
         Return F.ActiveMdiChild
     End Function
+
+    Private Shared Sub DoubleClick(ByVal c As Object)
+        c.GetType.GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
 
     Private Shared Function Ctl(ByVal frm As Control, ByVal strName As String) As Control
         Return frm.Controls.Find(strName, True)(0)
     End Function
 
-    ''' <summary>Shows the control's tab page, sets its text and lets its bindings take it, as leaving the box does.</summary>
-    Private Shared Sub Type(ByVal frm As Control, ByVal strName As String, ByVal strText As String)
+    ''' <summary>Shows the control's tab page, sets its bound property and lets the binding take it, as leaving the box does.</summary>
+    Private Shared Sub Type(ByVal frm As Control, ByVal strName As String, ByVal objValue As Object)
         Dim c As Control = Ctl(frm, strName)
         For Each p As Control In {c.Parent, c.Parent.Parent}
             If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
         Next
         Application.DoEvents()
-        c.Text = strText
-        For Each b As Binding In c.DataBindings
-            b.WriteValue()
-        Next
+        CallByName(c, c.DataBindings(0).PropertyName, CallType.Let, objValue)
+        c.DataBindings(0).WriteValue()
     End Sub
 
     ''' <summary>The object's row whose key has the value, loaded anew through its request class.</summary>
@@ -132,7 +147,7 @@ Public Class FormsTests
         Run("NewAndDelete")
     End Sub
     Public Shared Sub NewAndDelete()
-        OpenForm("Customer")
+        DoubleClick(Ctl(OpenList("Customer"), "gdList"))
         Tool("Edit")
         Tool("New")
         Dim frm As Form = F.ActiveMdiChild
@@ -160,6 +175,246 @@ Public Class FormsTests
         Tool("Close")
         Assert.Equal(F.LoadResString("ID_msg_RecordChanged"), Messages.Single)
         Assert.Equal("Leipzig", Db("Customer", "CustomerID", "ALFKI")("City"))
+    End Sub
+
+    Private Shared Sub Search(ByVal frmSearch As Form, ByVal strCaption As String, ByVal strValue As String)
+        Dim fld As Control = All(frmSearch).Single(Function(c) TypeOf c Is VelreLor.Windows.Forms.Search.CXSearchField AndAlso c.Parent.Visible AndAlso c.Controls(0).Text = strCaption)
+        CType(fld.Controls(1), ComboBox).SelectedItem = "Equal"
+        fld.Controls(2).Text = strValue
+    End Sub
+
+    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    Private Shared Function Field(ByVal o As Object, ByVal strName As String) As Object
+        Dim t As Type = o.GetType
+        Do Until t.GetField("_" & strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) IsNot Nothing
+            t = t.BaseType
+        Loop
+        Return t.GetField("_" & strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Shared Sub PressIn(ByVal frm As Control, ByVal strToolBar As String, ByVal intImage As Integer)
+        Dim tb As ToolBar = CType(Field(frm, strToolBar), ToolBar)
+        Press(tb, tb.Buttons.Cast(Of ToolBarButton).Last(Function(b) intImage < 0 OrElse b.ImageIndex = intImage))
+    End Sub
+
+    Private Shared Sub Click(ByVal frm As Object, ByVal strButton As String)
+        CType(Field(frm, strButton), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub FindOnARecordFormGivesRowsToNavigate()
+        Run("Navigate")
+    End Sub
+    Public Shared Sub Navigate()
+        Dim frm As Form = OpenForm("Customer")
+        Answers.Enqueue(Sub(s)
+                            PressIn(s, "tbMain", 0)
+                            Click(s, "cmdOK")
+                        End Sub)
+        Tool("Find")
+        Tool("Last")
+        Assert.Equal("SEVES", Ctl(frm, "txtCustomerID").Text)
+        Tool("Previous")
+        Assert.Equal("GREAL", Ctl(frm, "txtCustomerID").Text)
+        Tool("First")
+        Assert.Equal("ALFKI", Ctl(frm, "txtCustomerID").Text)
+        Dim tb As ToolbarEx = F.Controls.OfType(Of ToolbarEx).Single
+        Assert.False(tb.Buttons.OfType(Of ToolBarButtonEx).Single(Function(b) b.ButtonKey = "Previous").Enabled)
+        Tool("Next")
+        Tool("Edit")
+        Type(frm, "txtCity", "Paris")
+        Assert.False(tb.Buttons.OfType(Of ToolBarButtonEx).Single(Function(b) b.ButtonKey = "Next").Enabled)
+        Tool("Save")
+        Assert.Equal("Paris", Db("Customer", "CustomerID", "BONAP")("City"))
+    End Sub
+
+    <Fact>
+    Public Sub LookupsShowNamesAndStoreKeys()
+        Run("Lookups")
+    End Sub
+    Public Shared Sub Lookups()
+        Dim frm As Form = OpenForm("Product")
+        Dim cbo As ComboBox = CType(Ctl(frm, "cboSupplierID"), ComboBox)
+        Assert.Equal(Db("Supplier", "SupplierID", cbo.SelectedValue)("CompanyName"), cbo.Text)
+        Tool("Edit")
+        Type(frm, "cboSupplierID", 2)
+        Type(frm, "chkDiscontinued", True)
+        Type(frm, "lstCategoryID", 3)
+        Tool("Save")
+        Dim row As DataRow = Db("Product", "ProductID", 1)
+        Assert.Equal({2, 3}, {CInt(row("SupplierID")), CInt(row("CategoryID"))})
+        Assert.True(CBool(row("Discontinued")))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerPromptOnTheOrderForm()
+        Run("CustomerPrompt")
+    End Sub
+    Public Shared Sub CustomerPrompt()
+        Dim frm As Form = OpenForm("Order")
+        Tool("Edit")
+        Answers.Enqueue(Sub(m)
+                            Dim gd As System.Windows.Forms.DataGrid = CType(Ctl(m, "gdList"), System.Windows.Forms.DataGrid)
+                            Assert.Equal("ALFKI", CType(gd.DataSource, DataView)(gd.CurrentRowIndex)("CustomerID"))
+                            gd.CurrentRowIndex = 2
+                            m.DialogResult = DialogResult.OK
+                        End Sub)
+        Click(Ctl(frm, "cpfCustomerID"), "cmdPrompt")
+        Assert.Equal("GREAL", Ctl(frm, "cpfCustomerID").Text)
+        Tool("Save")
+        Assert.Equal("GREAL", Db("Order", "OrderID", 1)("CustomerID"))
+    End Sub
+
+    <Fact>
+    Public Sub ChildGridsOpenAndDeleteTheirRows()
+        Run("ChildGrids")
+    End Sub
+    Public Shared Sub ChildGrids()
+        Dim frmCat As Form = OpenForm("Category")
+        Tool("EditRow")
+        Assert.Same(frmCat, CType(F.ActiveMdiChild, CXMdiChildForm).Caller)
+        Dim frm As Form = OpenForm("Order")
+        Tool("Edit")
+        Answers.Enqueue(Sub(d)
+                            Answers.Enqueue(Sub(sn)
+                                                Type(sn, "txtSerialNumber", "SN-NEW")
+                                                Click(sn, "cmdOK")
+                                            End Sub)
+                            DoubleClick(Field(d, "gd__OrderDetailSN"))
+                            Type(d, "txtQuantity", "77")
+                            Click(d, "cmdOK")
+                        End Sub)
+        Tool("EditRow")
+        Assert.NotNull(Db("OrderDetailSN", "SerialNumber", "SN-NEW"))
+        Assert.Equal(77, CInt(Db("OrderDetail", "Quantity", 77)("Quantity")))
+        Dim dv As DataView = CType(CType(Field(frm, "gd__OrderDetail"), System.Windows.Forms.DataGrid).DataSource, DataView)
+        Dim intRows As Integer = dv.Count
+        Tool("DeleteRow")
+        Tool("Save")
+        Tool("Browse")
+        Tool("Refresh")
+        Assert.Equal(intRows - 1, CType(CType(Field(frm, "gd__OrderDetail"), System.Windows.Forms.DataGrid).DataSource, DataView).Count)
+    End Sub
+
+    <Fact>
+    Public Sub DialogsSaveOnApplyAndOK()
+        Run("Dialogs")
+    End Sub
+    Public Shared Sub Dialogs()
+        Answers.Enqueue(Sub(d)
+                            Type(d, "txtPhone", "111")
+                            Click(d, "cmdApply")
+                            Assert.Equal("111", Db("Shipper", "ShipperID", 1)("Phone"))
+                            Type(d, "txtPhone", "222")
+                            Answers.Enqueue(Sub(m) m.Controls.OfType(Of Button).Single(Function(b) b.Text = "No").PerformClick())
+                            Click(d, "cmdCancel")
+                        End Sub)
+        OpenForm("Shipper")
+        Assert.Equal("111", Db("Shipper", "ShipperID", 1)("Phone"))
+        Answers.Enqueue(Sub(d)
+                            Type(d, "txtPhone", "333")
+                            Click(d, "cmdOK")
+                        End Sub)
+        Tool("Form")
+        Assert.Equal("333", Db("Shipper", "ShipperID", 1)("Phone"))
+    End Sub
+
+    <Fact>
+    Public Sub FindWithTwoOrPagesAndASavedFilter()
+        Run("Find")
+    End Sub
+    Public Shared Sub Find()
+        Dim gd As System.Windows.Forms.DataGrid = CType(Ctl(OpenList("Customer"), "gdList"), System.Windows.Forms.DataGrid)
+        Answers.Enqueue(Sub(s)
+                            Search(s, "City", "London")
+                            PressIn(s, "tbPages", -1)
+                            Search(s, "Country", "Germany")
+                            Answers.Enqueue(Sub(v)
+                                                CType(Field(v, "txtName"), TextBox).Text = "FormsTests"
+                                                Click(v, "cmdOK")
+                                            End Sub)
+                            PressIn(s, "tbMain", 3)
+                            Click(s, "cmdOK")
+                        End Sub)
+        Tool("Find")
+        Assert.Equal({"ALFKI", "SEVES"}, CType(gd.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) CStr(r("CustomerID"))).OrderBy(Function(x) x))
+        Answers.Enqueue(Sub(s)
+                            PressIn(s, "tbMain", 0)
+                            Answers.Enqueue(Sub(o)
+                                                CType(Field(o, "lstFilters"), ListBox).SelectedItem = "FormsTests"
+                                                Click(o, "cmdOK")
+                                            End Sub)
+                            PressIn(s, "tbMain", 1)
+                            Click(s, "cmdOK")
+                        End Sub)
+        Tool("Find")
+        Assert.Equal(2, CType(gd.DataSource, DataView).Count)
+    End Sub
+
+    <Fact>
+    Public Sub PictureFromAFileClearedCutAndPasted()
+        Run("Pictures")
+    End Sub
+    Public Shared Sub Pictures()
+        Dim strFile As String = Path.Combine(Dir, "FormsData", "picture.bmp")
+        Using bmp As New Bitmap(4, 3)
+            bmp.Save(strFile, Imaging.ImageFormat.Bmp)
+        End Using
+        Dim frm As Form = OpenForm("Category")
+        Dim pic As VelreLor.Windows.Controls.CXPicture = CType(Ctl(frm, "picPicture_"), VelreLor.Windows.Controls.CXPicture)
+        Dim Picture As Func(Of Object) = Function() Db("Category", "CategoryID", 1)("Picture")
+        Tool("Edit")
+        Answers.Enqueue(Sub(d) OpenFile(d, strFile))
+        PressIn(pic, "tbMain", 0)
+        Tool("Save")
+        Assert.Equal(New Bitmap(strFile).Size, New Bitmap(New MemoryStream(CType(Picture(), Byte()))).Size)
+        Tool("Browse")
+        Tool("Refresh")
+        Assert.Equal(New Size(4, 3), pic.Controls.Find("PictureBox1", True)(0).Size)
+        Tool("Edit")
+        PressIn(pic, "tbMain", 2)
+        Tool("Save")
+        Assert.IsType(Of DBNull)(Picture())
+        PressIn(pic, "tbMain", 4)
+        Tool("Save")
+        Assert.IsType(Of Byte())(Picture())
+    End Sub
+
+    <Fact>
+    Public Sub GridColumnEditorsWriteTheirValues()
+        Run("GridEditors")
+    End Sub
+    Public Shared Sub GridEditors()
+        Dim gd As System.Windows.Forms.DataGrid = CType(Ctl(OpenList("Order"), "gdList"), System.Windows.Forms.DataGrid)
+        Tool("Edit")
+        gd.CurrentCell = New DataGridCell(2, 2)
+        Dim cbo As ComboBox = gd.Controls.OfType(Of ComboBox).Single(Function(c) c.Visible)
+        cbo.SelectedValue = 1
+        gd.CurrentCell = New DataGridCell(0, 0)
+        Tool("Save")
+        Assert.Equal(1, CInt(Db("Order", "OrderID", 3)("EmployeeID")))
+        gd = CType(Ctl(OpenList("Category"), "gdList"), System.Windows.Forms.DataGrid)
+        Tool("Edit")
+        Dim strFile As String = Path.Combine(Dir, "FormsData", "picture.bmp")
+        Using bmp As New Bitmap(4, 3)
+            bmp.Save(strFile, Imaging.ImageFormat.Bmp)
+        End Using
+        For Each intButton As Integer In {0, 2}
+            gd.CurrentCell = New DataGridCell(0, 3)
+            If intButton = 0 Then Answers.Enqueue(Sub(d) OpenFile(d, strFile))
+            Press(gd.Controls.OfType(Of ToolBar).Single, gd.Controls.OfType(Of ToolBar).Single.Buttons(intButton))
+            gd.CurrentCell = New DataGridCell(1, 1)
+            Tool("Save")
+            Assert.Equal(intButton = 0, TypeOf Db("Category", "CategoryID", 1)("Picture") Is Byte())
+        Next
+    End Sub
+
+    Private Shared Sub OpenFile(ByVal frmDialog As Form, ByVal strFile As String)
+        All(frmDialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+        All(frmDialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
     End Sub
 
 End Class
