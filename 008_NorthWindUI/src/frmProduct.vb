@@ -45,7 +45,8 @@ Public Class frmProduct
 
         '.Discontinued
         Me.chkDiscontinued.DataBindings.Clear()
-        Me.chkDiscontinued.DataBindings.Add("Checked", CurrRow, "Discontinued")
+        ' A new row's empty Discontinued shows unchecked.
+        Me.chkDiscontinued.DataBindings.Add("Checked", CurrRow, "Discontinued", True, DataSourceUpdateMode.OnValidation, False)
 
         '.ProductID
         Me.txtProductID.DataBindings.Clear()

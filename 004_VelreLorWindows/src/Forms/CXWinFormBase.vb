@@ -164,10 +164,10 @@ Public Class CXWinFormBase
 
     ''' <summary>
     ''' Only a new value makes the form dirty: Mono's bindings write every control's value back
-    ''' when the form closes.
+    ''' when the form closes, an empty column coming back as an empty text.
     ''' </summary>
     Private Sub DataColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
-        If Not Object.Equals(e.Row(e.Column), e.ProposedValue) Then SetDirty(True)
+        If Not (Object.Equals(e.Row(e.Column), e.ProposedValue) OrElse IsDBNull(e.Row(e.Column)) AndAlso "".Equals(e.ProposedValue)) Then SetDirty(True)
     End Sub
 
     Protected Sub SetDirty(ByVal DirtyStatus As Boolean)
@@ -220,6 +220,9 @@ Public Class CXWinFormBase
     Private Sub CXWinFormBase_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim strMsg As MsgBoxStyle
         Dim intResponse As MsgBoxResult
+        ' Mono cancels the close when a box cannot be written back, such as an empty number; the
+        ' question below decides.
+        e.Cancel = False
         ' Yes saves and closes, No closes without saving, and Cancel keeps the form open.
         If IsDirty Then
             strMsg = MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question
