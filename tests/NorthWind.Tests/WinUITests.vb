@@ -86,13 +86,15 @@ Public Class WinUITests
     Public Sub OnlyANewValueOrADeletedRowMakesARecordFormDirty()
         Dim ds As New DataSet
         ds.Tables.Add("Product").Columns.Add("ProductID", GetType(Integer))
+        ds.Tables(0).Columns.Add("ProductName")
         ds.Tables(0).Rows.Add(1)
         ds.Tables(0).Rows.Add(2)
         ds.AcceptChanges()
         Using f As New frmRows
             f.Initialize(New WinLibTests.TestApp, ds, 0, Nothing)
-            ' Mono's bindings write every control's value back when a form closes.
+            ' Mono's bindings write every control's value back when a form closes, an empty column as "".
             ds.Tables(0).Rows(0)("ProductID") = 1
+            ds.Tables(0).Rows(0)("ProductName") = ""
             Assert.False(f.IsDirty)
             ds.Tables(0).Rows(1).Delete()
             Assert.True(f.IsDirty)
