@@ -5,11 +5,13 @@ Imports VelreLor.Common.BusinessObject.BaseClass
 Imports VelreLor.Common.BusinessObject.Filters
 
 ''' <summary>
-''' The record forms of the Windows program (W4 to W13), driven through frmMain's toolbar as a user
+''' The record forms of the Windows program (W4 to W14), driven through frmMain's toolbar as a user
 ''' drives them. Each job runs in FormsHost.exe beside this assembly (frmMain finds its layout and
 ''' database from the running program's path) on a copy of the database in a subfolder here, which
-''' frmMain finds before the repository's Data folder.
+''' frmMain finds before the repository's Data folder. The display's windows are shared with
+''' WinUITests, so the two classes do not run at once.
 ''' </summary>
+<Collection("Display")>
 Public Class FormsTests
 
     Private Shared ReadOnly Dir As String = Path.GetDirectoryName(New Uri(GetType(FormsTests).Assembly.CodeBase).LocalPath)

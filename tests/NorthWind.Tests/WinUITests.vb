@@ -5,6 +5,7 @@ Imports VelreLor.Windows.Forms
 
 ' The Windows Forms program NorthWindUI as the README starts it (P2, W1, W3), and the names
 ' frmMain joins its request classes and forms by. Needs a display and xdotool.
+<Collection("Display")>
 Public Class WinUITests
 
     Private Shared Function XDoTool(ByVal strArgs As String) As String
