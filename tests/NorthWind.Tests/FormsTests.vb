@@ -21,6 +21,10 @@ Public Class FormsTests
         File.Copy(Path.Combine(Dir, "..", "..", "..", "..", "..", "Data", "nwind.mdb"), Path.Combine(Dir, "FormsData", "nwind.mdb"), True)
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Dir, "FormsHost.exe") & """ " & strJob) With {.UseShellExecute = False, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A home of its own, so the file dialog's last folder and the saved filters start anew.
+        Dim strHome As String = Path.Combine(Dir, "FormsData", "home")
+        If Directory.Exists(strHome) Then Directory.Delete(strHome, True)
+        psi.EnvironmentVariables("HOME") = Directory.CreateDirectory(strHome).FullName
         Using p As Process = Process.Start(psi)
             Dim strErr As String = p.StandardError.ReadToEnd
             Assert.True(p.WaitForExit(120000))

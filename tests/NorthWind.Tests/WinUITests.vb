@@ -19,10 +19,10 @@ Public Class WinUITests
     End Function
 
     ''' <summary>
-    ''' Waits up to 20 seconds for more than intBefore windows named strName; returns the last one's id.
+    ''' Waits up to intTries half seconds for more than intBefore windows named strName; returns the last one's id.
     ''' </summary>
-    Private Shared Function WaitWindow(ByVal strName As String, ByVal objProcess As Process, Optional ByVal intBefore As Integer = 0) As String
-        For intTry As Integer = 1 To 40
+    Private Shared Function WaitWindow(ByVal strName As String, ByVal objProcess As Process, Optional ByVal intBefore As Integer = 0, Optional ByVal intTries As Integer = 40) As String
+        For intTry As Integer = 1 To intTries
             Dim strIds() As String = XDoTool("search --name ""^" & strName & "$""").Split(CChar(vbLf))
             If strIds(0) <> "" And strIds.Length > intBefore Then Return strIds(strIds.Length - 1)
             If objProcess.HasExited Then Return ""
@@ -38,19 +38,30 @@ Public Class WinUITests
         Dim objInfo As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NorthWindUI.exe") & """")
         objInfo.UseShellExecute = False
         objInfo.EnvironmentVariables("MONO_IOMAP") = "all"
+        objInfo.RedirectStandardError = True
         Using objProcess As Process = Process.Start(objInfo)
+            ' What the program wrote on its way out goes into a failure's message.
+            Dim sbErr As New Text.StringBuilder
+            AddHandler objProcess.ErrorDataReceived, Sub(s, e) sbErr.AppendLine(e.Data)
+            objProcess.BeginErrorReadLine()
             Try
                 ' The title comes from the layout and the string table.
                 Dim strMain As String = WaitWindow("NorthWind", objProcess)
-                Assert.NotEqual("", strMain)
+                Assert.True(strMain <> "", sbErr.ToString)
                 Dim strBar As String = WaitWindow("ExplorerBar1", objProcess)
-                ' Other tests' windows may lie over it.
-                XDoTool("windowraise " & strMain)
                 Dim strIds As String = XDoTool("search --name ""^Customers$""")
-                ' Customer is the first entry of the second group (Sales), under three Products entries.
-                XDoTool("mousemove --window " & strBar & " 40 142 click 1")
-                ' The list is titled from the layout only after its rows have loaded.
-                Assert.NotEqual("", WaitWindow("Customers", objProcess, If(strIds = "", 0, strIds.Split(CChar(vbLf)).Length)))
+                Dim strList As String = ""
+                ' The bar's window comes before its entries, so a click that opens nothing is repeated.
+                For intClick As Integer = 1 To 10
+                    ' Other tests' windows may lie over it.
+                    XDoTool("windowraise " & strMain)
+                    ' Customer is the first entry of the second group (Sales), under three Products entries.
+                    XDoTool("mousemove --window " & strBar & " 40 142 click 1")
+                    ' The list is titled from the layout only after its rows have loaded.
+                    strList = WaitWindow("Customers", objProcess, If(strIds = "", 0, strIds.Split(CChar(vbLf)).Length), 4)
+                    If strList <> "" Then Exit For
+                Next
+                Assert.True(strList <> "", sbErr.ToString)
                 Assert.False(objProcess.HasExited)
             Finally
                 Try
