@@ -10,11 +10,7 @@ Public Class DataTests
     Private mstrCn As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mstrFile
 
     Public Sub New()
-        Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until IO.File.Exists(IO.Path.Combine(strDir, "Data", "nwind.mdb"))
-            strDir = IO.Path.GetDirectoryName(strDir.TrimEnd("/"c))
-        Loop
-        IO.File.Copy(IO.Path.Combine(strDir, "Data", "nwind.mdb"), mstrFile, True)
+        IO.File.Copy(LayoutTests.RepoPath("Data", "nwind.mdb"), mstrFile, True)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

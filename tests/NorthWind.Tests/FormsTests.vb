@@ -18,7 +18,7 @@ Public Class FormsTests
 
     Private Shared Sub Run(ByVal strJob As String)
         Directory.CreateDirectory(Path.Combine(Dir, "FormsData"))
-        File.Copy(Path.Combine(Dir, "..", "..", "..", "..", "..", "Data", "nwind.mdb"), Path.Combine(Dir, "FormsData", "nwind.mdb"), True)
+        File.Copy(LayoutTests.RepoPath("Data", "nwind.mdb"), Path.Combine(Dir, "FormsData", "nwind.mdb"), True)
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Dir, "FormsHost.exe") & """ " & strJob) With {.UseShellExecute = False, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' A home of its own, so the file dialog's last folder and the saved filters start anew.

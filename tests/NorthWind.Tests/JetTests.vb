@@ -12,11 +12,7 @@ Public Class JetTests
     Private mstrConnect As String
 
     Public Sub New()
-        Dim objDir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.File.Exists(IO.Path.Combine(objDir.FullName, "Data", "nwind.mdb"))
-            objDir = objDir.Parent
-        Loop
-        IO.File.Copy(IO.Path.Combine(objDir.FullName, "Data", "nwind.mdb"), mstrFile, True)
+        IO.File.Copy(LayoutTests.RepoPath("Data", "nwind.mdb"), mstrFile, True)
         mstrConnect = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mstrFile.Replace("/", "\")
     End Sub
 

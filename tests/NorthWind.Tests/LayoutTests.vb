@@ -5,7 +5,8 @@ Imports VelreLor.Common.BusinessObject.CXAttribute
 ' and 006's request classes.
 Public Class LayoutTests
 
-    Private Shared Function RepoPath(ByVal ParamArray strParts() As String) As String
+    ''' <summary>A path in the repository, found upwards from the test assembly's folder by its ui folder.</summary>
+    Friend Shared Function RepoPath(ByVal ParamArray strParts() As String) As String
         Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.Directory.Exists(IO.Path.Combine(strDir, "ui"))
             strDir = IO.Path.GetDirectoryName(strDir.TrimEnd("/"c))

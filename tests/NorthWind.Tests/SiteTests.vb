@@ -18,10 +18,7 @@ Public Class SiteFixture
     Private ReadOnly mobjHost As Process
 
     Public Sub New()
-        Dim strRepo As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(strRepo, "007_NorthWind"))
-            strRepo = Path.GetDirectoryName(strRepo.TrimEnd("/"c))
-        Loop
+        Dim strRepo As String = LayoutTests.RepoPath()
         Copy(Path.Combine(strRepo, "007_NorthWind", "src"), Path.Combine(mstrRoot, "site"))
         Copy(Path.Combine(strRepo, "ui"), Path.Combine(mstrRoot, "ui"))
         Directory.CreateDirectory(Path.Combine(mstrRoot, "Data"))

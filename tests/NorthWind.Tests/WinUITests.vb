@@ -74,12 +74,8 @@ Public Class WinUITests
 
     <Fact>
     Public Sub EveryLayoutObjectHasARequestClassAndAForm()
-        Dim strDir As String = AppDomain.CurrentDomain.BaseDirectory
         Dim objLayout As New CXLayoutFile
-        Do Until IO.Directory.Exists(IO.Path.Combine(strDir, "ui"))
-            strDir = IO.Path.GetDirectoryName(strDir.TrimEnd("/"c))
-        Loop
-        objLayout.LoadLayout(IO.Path.Combine(strDir, "ui/NorthWind.xml"))
+        objLayout.LoadLayout(LayoutTests.RepoPath("ui", "NorthWind.xml"))
         Using f As New frmMain
             For Each de As DictionaryEntry In objLayout.CXObjectLays
                 Dim strName As String = CType(de.Value, CXObjectLay).Name
