@@ -115,7 +115,7 @@ Public Class FormsTests
         Next
         Application.DoEvents()
         CallByName(c, c.DataBindings(0).PropertyName, CallType.Let, objValue)
-        c.DataBindings(0).WriteValue()
+        c.GetType.GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New System.ComponentModel.CancelEventArgs})
     End Sub
 
     ''' <summary>The object's row whose key has the value, loaded anew through its request class.</summary>
@@ -235,6 +235,9 @@ Public Class FormsTests
         Assert.False(tb.Buttons.OfType(Of ToolBarButtonEx).Single(Function(b) b.ButtonKey = "Next").Enabled)
         Tool("Save")
         Assert.Equal("Paris", Db("Customer", "CustomerID", "BONAP")("City"))
+        Assert.Equal("Berlin", Db("Customer", "CustomerID", "ALFKI")("City"))
+        Tool("Close")
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>

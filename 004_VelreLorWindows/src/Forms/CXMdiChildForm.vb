@@ -53,6 +53,7 @@ Public Class CXMdiChildForm
                 End If
         End Select
         ' DataBind runs for every case, even when the position did not change.
+        ReleaseBindings(Me)
         DataBind()
     End Sub
 

@@ -115,9 +115,23 @@ Public Class CXWinFormBase
             Next
             ' Handlers are attached before binding, so data changed during DataBind also marks the
             ' form dirty.
+            ReleaseBindings(Me)
             DataBind()
         End Set
     End Property
+
+    ''' <summary>
+    ''' Under Mono a binding taken off by DataBindings.Clear still writes its control's value into
+    ''' its row, so the bindings made so far stop writing before DataBind binds anew.
+    ''' </summary>
+    Protected Sub ReleaseBindings(ByVal objParent As Control)
+        For Each objControl As Control In objParent.Controls
+            For Each objBinding As Binding In objControl.DataBindings
+                objBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            Next
+            ReleaseBindings(objControl)
+        Next
+    End Sub
 
     Public Overridable Sub Format()
         Dim objLayoutFile As CXLayoutFile
