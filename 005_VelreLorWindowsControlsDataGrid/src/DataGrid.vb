@@ -66,8 +66,12 @@ Public Class DataGrid
     ''' </summary>
     Public Sub FindGridRow(ByVal ColName As String, ByVal value As Object) Implements IGrid.FindGridRow
         ' The grid takes a new current row only once its window exists, so a list that is not
-        ' shown yet gets its window first.
-        If Not IsHandleCreated Then CreateHandle()
+        ' shown yet gets its window first, at the size its form gives it: Mono's grid keeps the
+        ' rows it scrolled past at a smaller size hidden, with no scroll bar.
+        If Not IsHandleCreated Then
+            FindForm.PerformLayout()
+            CreateHandle()
+        End If
         For intRow As Integer = 0 To Rows.Count - 1
             If CType(Rows.List(intRow), DataRowView).Item(ColName) & "" = value & "" Then
                 Rows.Position = intRow

@@ -17,6 +17,7 @@ Public Class CXGridFormatter
         Dim objField As CXField
         Dim objColumn As DataGridColumn
         Dim strField As String
+        Dim strCaption As String
         Dim colPlaces As New ArrayList
         Dim colListed As New SortedList
         Dim lngPos As Integer
@@ -37,7 +38,9 @@ Public Class CXGridFormatter
                 For Each objEntry In objColumnList.Columns
                     objField = CType(objObjectLay.Columns.Item(CType(objEntry.Value, NameItem).Name), CXField)
                     If objField.FieldName = strField Or objField.dbName = strField Then
-                        objColumn.HeaderText = objProxy.LoadResString(objField.FieldCaption)
+                        strCaption = objProxy.LoadResString(objField.FieldCaption)
+                        ' A grid formatted on every post-back keeps the sort arrow put after its caption.
+                        If Not objColumn.HeaderText.StartsWith(strCaption & "<span") Then objColumn.HeaderText = strCaption
                         objColumn.Visible = True
                         colPlaces.Add(lngIndex)
                         colListed.Add(lngPos * objGrid.Columns.Count + lngIndex, objColumn)

@@ -237,6 +237,10 @@ Public Class frmMain
         End If
     End Sub
 
+    Private Sub mnuFileQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileQuit.Click
+        Me.Close()
+    End Sub
+
     Private Sub splMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles splMain.Move
         ' This keeps the tree's width equal to the splitter's position.
         tvSW.Width = splMain.Left

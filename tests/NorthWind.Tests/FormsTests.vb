@@ -241,6 +241,15 @@ Public Class FormsTests
     End Sub
 
     <Fact>
+    Public Sub FileQuitClosesTheProgram()
+        Run("Quit")
+    End Sub
+    Public Shared Sub Quit()
+        CType(Field(F, "mnuFileQuit"), MenuItem).PerformClick()
+        Assert.True(F.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub LookupsShowNamesAndStoreKeys()
         Run("Lookups")
     End Sub
@@ -382,7 +391,7 @@ Public Class FormsTests
         Assert.Equal(New Bitmap(strFile).Size, New Bitmap(New MemoryStream(CType(Picture(), Byte()))).Size)
         Tool("Browse")
         Tool("Refresh")
-        Assert.Equal(New Size(4, 3), pic.Controls.Find("PictureBox1", True)(0).Size)
+        Assert.Equal(New Size(5, 4), pic.Controls.Find("PictureBox1", True)(0).Size)
         Tool("Edit")
         PressIn(pic, "tbMain", 2)
         Tool("Save")

@@ -221,8 +221,10 @@ Public Class SiteTests
         objPage.Click("Colours", "Edit")
         objPage.Click("Colours", "Update", "QtyE", "9")
         Assert.Contains("1 1 1 Red 9 Edit", objPage.Text)
+        Const strArrow As String = "<span style=""font-family:webdings;font-size:X-Small;""> "
         objPage.Click("Colours", "Line ID")
-        objPage.Click("Colours", "Line ID")
+        objPage.Click("Colours", "Line ID" & strArrow & "5</span>")
+        Assert.Contains("Line ID" & strArrow & "6</span>", objPage.Html)
         Assert.Matches("2 1 1 Blue 4 Edit .* 1 1 1 Red 9 Edit", objPage.Text)
         Assert.Equal("12", Open("OrderDetailForm.aspx?OrderID=1&ProductID=1").Field("QuantityX"))
     End Sub

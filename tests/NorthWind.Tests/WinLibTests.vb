@@ -6,6 +6,8 @@ Imports VelreLor.Windows.Forms.Search
 Imports VelreLor.Windows.Controls
 Imports VelreLor.Windows.Controls.DataGrid
 
+' Its forms share the display with FormsTests and WinUITests, which take pictures of it.
+<Collection("Display")>
 Public Class WinLibTests
 
     ' The host side the forms and the grid talk to, over a small layout of the Product object.
@@ -203,6 +205,48 @@ Public Class WinLibTests
         Assert.Equal({"Product", "<ROOT><ProductID>6</ProductID></ROOT>", f}, app.Loaded)
         g.Delete()
         Assert.Equal(DataRowState.Deleted, f.Data.Tables(0).Rows(1).RowState)
+    End Sub
+
+    <Fact>
+    Public Sub RowFoundBeforeTheFormShowsLeavesTheRowsAboveInView()
+        Dim f As New Form
+        Dim g As New VelreLor.Windows.Controls.DataGrid.DataGrid With {.Dock = DockStyle.Fill}
+        ' Added as a designer adds it: the form lays it out when it shows.
+        f.SuspendLayout()
+        f.Controls.Add(g)
+        f.ResumeLayout(False)
+        Dim dt As DataTable = Products.Tables(0)
+        dt.Rows.Add(8, 1, Date.Today)
+        dt.Rows.Add(9, 1, Date.Today)
+        g.DataSource = dt.DefaultView
+        g.FindGridRow("ProductID", 9)
+        f.Show()
+        f.Close()
+        Assert.Equal(4, g.CurrentRowIndex)
+        Assert.Equal(0, CInt(GetType(System.Windows.Forms.DataGrid).GetProperty("FirstVisibleRow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g)))
+    End Sub
+
+    <Fact>
+    Public Sub PictureShowsA24BitBitmapWhole()
+        Dim f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Point.Empty}
+        Dim pic As New CXPicture With {.Dock = DockStyle.Fill}
+        f.Controls.Add(pic)
+        f.Show()
+        Dim ms As New MemoryStream
+        Using bmp As New Bitmap(60, 45, Imaging.PixelFormat.Format24bppRgb)
+            Graphics.FromImage(bmp).Clear(Color.Red)
+            bmp.Save(ms, Imaging.ImageFormat.Bmp)
+        End Using
+        pic.Value = ms.ToArray
+        Dim box As Control = pic.Controls.Find("PictureBox1", True)(0)
+        Application.DoEvents()
+        box.Refresh()
+        Dim shot As New Bitmap(60, 45)
+        Graphics.FromImage(shot).CopyFromScreen(box.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+        f.Close()
+        For Each pt As Point In {New Point(0, 0), New Point(30, 22), New Point(59, 44)}
+            Assert.Equal(Color.Red.ToArgb, shot.GetPixel(pt.X, pt.Y).ToArgb)
+        Next
     End Sub
 
     <Fact>

@@ -48,8 +48,8 @@ Public Class CXPicture
                 With PictureBox1
                     .Image = bm
                     ' The box takes the image size so the auto-scrolling panel can show it at full
-                    ' size.
-                    .Size = bm.Size
+                    ' size, and a pixel more: Mono paints nothing in a box that a 24-bit image covers.
+                    .Size = bm.Size + New Size(1, 1)
                 End With
 
                 ' This writes to the record only while mblnChanged is set, so values pushed in by
