@@ -52,10 +52,11 @@ Public Class CollectionEx
     Public Function Add(ByVal obj As Object, ByVal key As String) As Boolean
         Dim intIndex As Integer
         Try
-            ' The object goes into the list before its key. A duplicate or Nothing key makes
-            ' Hashtable.Add throw, and the call returns False instead.
-            intIndex = mobjList.Add(obj) + 1
+            ' The key goes in before the object. A duplicate or Nothing key makes Hashtable.Add
+            ' throw, and the call returns False with the list unchanged.
+            intIndex = mobjList.Count + 1
             mobjKeys.Add(key, intIndex)
+            mobjList.Add(obj)
             Return True
         Catch ex As Exception
             Return False

@@ -61,6 +61,26 @@ Public Class DataTests
         Assert.Equal("0171-555", tbl.Select("CustomerID = 'ALFKI'")(0)("Cell Phone 2"))
         Assert.Empty(tbl.Select("CustomerID = 'SEVES'"))
         Assert.Equal("0172-0", tbl.Select("CustomerID = 'NEWCO'")(0)("Cell Phone"))
+
+        ' A row that fails (a key already stored) undoes the whole save and is reported.
+        tbl.Select("CustomerID = 'ALFKI'")(0)("City") = "Bonn"
+        rowNew = tbl.NewRow()
+        rowNew("CustomerID") = "NEWCO"
+        rowNew("CompanyName") = "Again"
+        tbl.Rows.Add(rowNew)
+        Assert.ThrowsAny(Of Exception)(Sub() objReq.Save(tbl.DataSet))
+        Assert.Equal("Berlin", objReq.LoadDataSet().Tables(0).Select("CustomerID = 'ALFKI'")(0)("City"))
+        Dim objDetail As New OrderDetailReq(mstrCn)
+        objDetail.IncludeChildren = True
+        ds = objDetail.LoadDataSet()
+        ds.Tables("OrderDetail").Rows(0)("Quantity") = 99
+        Dim rowSN As DataRow = ds.Tables("OrderDetailSN").NewRow()
+        rowSN("OrderID") = 1
+        rowSN("ProductID") = 1
+        rowSN("SerialNumber") = "SN-1001"
+        ds.Tables("OrderDetailSN").Rows.Add(rowSN)
+        Assert.ThrowsAny(Of Exception)(Sub() objDetail.Save(ds))
+        Assert.NotEqual(99, CInt(objDetail.LoadDataSet().Tables("OrderDetail").Rows(0)("Quantity")))
     End Sub
 
     <Fact>
@@ -124,6 +144,18 @@ Public Class DataTests
         Dim tblColor As DataTable = objLookup.GetColorList().Tables(0)
         Assert.Equal("Purple", tblColor.Rows(3)("Value"))
         Assert.Equal(4, New OrderDetailColorReq(mstrCn).LoadDataSet().Tables(0).Select("Color IN ('Red', 'Green', 'Blue', 'Purple')").Length)
+
+        ' A list whose first load fails (the database away for a moment) loads on the next call.
+        Dim objRetry As New Lookup(mstrCn)
+        Dim astrLists() As String = {"GetCategoriesList", "GetProductList", "GetEmployeeList", "GetCustomerList", "GetSupplierList", "GetShipperList"}
+        IO.File.Move(mstrFile, mstrFile & ".away")
+        For Each strList As String In astrLists
+            Assert.ThrowsAny(Of Exception)(Function() CallByName(objRetry, strList, CallType.Method))
+        Next
+        IO.File.Move(mstrFile & ".away", mstrFile)
+        For Each strList As String In astrLists
+            Assert.NotEmpty(CType(CallByName(objRetry, strList, CallType.Method), DataSet).Tables(0).Rows)
+        Next
     End Sub
 
 End Class
@@ -170,12 +202,13 @@ Public Class FilterRuleTests
         Dim objAll As New CXFilters
         Dim objGroup As New CXFilters
         objGroup.Add(Range(ConditionOperator.Equal, "5"))
+        objGroup.Index = 2
         objAll.Add(objGroup)
 
         Dim objCopy As CXFilters = CType(objAll.Clone(), CXFilters)
         CType(objGroup(0), CXRangeFilter).Value1 = "6"
 
-        Assert.Equal(" WHERE (([P].[Unit Price] = @0Unit_Price))", objCopy.WhereClause("P", New System.Data.SqlClient.SqlCommand))
+        Assert.Equal(" WHERE (([P].[Unit Price] = @2Unit_Price))", objCopy.WhereClause("P", New System.Data.SqlClient.SqlCommand))
         Assert.Equal("5", CType(CType(objCopy(0), CXFilters)(0), CXRangeFilter).Value1)
     End Sub
 

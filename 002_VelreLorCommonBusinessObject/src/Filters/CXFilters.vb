@@ -89,7 +89,7 @@ Public Class CXFilters
                     End If
                     strClause &= "(" & strTemp & ")"
                 End If
-            Catch
+            Catch When TypeOf InnerList.Item(i) Is CXFilters
                 Dim objFilter As CXFilters
                 objFilter = CType(InnerList.Item(i), CXFilters)
                 strTemp = CType(objFilter, CXFilters).WhereClause(strSrcTable, cmd)
@@ -117,9 +117,10 @@ Public Class CXFilters
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
         Dim ParentFilter As New CXFilters
+        ParentFilter.Index = Index
 
         Dim TempFilters As CXFilters
-        Dim ChildFilter As CXRangeFilter
+        Dim ChildFilter As CXFilterBase
 
         If IsCollection Then
             For Each TempFilters In Me

@@ -291,6 +291,7 @@ Public Class CategoryReq
                 strSQL = strSQL & WhereClause("Categories", cmd) & ")"
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
+                cmd.Parameters.Clear()
             End If
             strSQL = "DELETE FROM Categories "
             strSQL = strSQL & WhereClause("Categories", cmd) & " "
@@ -374,7 +375,7 @@ Public Class CategoryReq
                             Update(row, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("Category") Is Nothing
             End Try
             Try
                 rows = obj.Tables("Product").Rows
@@ -389,7 +390,7 @@ Public Class CategoryReq
                             reqProduct.Update(row, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("Product") Is Nothing
             End Try
             trans.Commit()
             cn.Close()

@@ -302,7 +302,7 @@ Public Class CustomerReq
                     Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                 End Select
               Next objRow
-            Catch
+            Catch When obj.Tables("Customer") Is Nothing
             End Try
             trans.Commit()
             cn.Close()

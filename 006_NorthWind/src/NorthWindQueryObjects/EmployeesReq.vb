@@ -290,7 +290,7 @@ Namespace NorthWindQueryObjects
                                 Update(objRow,objConnection,objTrans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("Employees") Is Nothing
                     'table deleted. Look In the Schema. 
                 End Try
                 objTrans.Commit()

@@ -93,8 +93,8 @@ Namespace NorthWindQueryObjects
 
         '	Descr:	Lookup Based on Table Categories
         Public Function GetCategoriesList() As DataSet
-            ' The field is Nothing only until the first call; from then on the cached DataSet is
-            ' returned without a query.
+            ' The field is Nothing only until the first call that succeeds; from then on the cached
+            ' DataSet is returned without a query.
             If mobjDSGetCategoriesList Is Nothing Then
                 '	Declaration of Local Objects
                 Dim objDataAdapter As New OleDbDataAdapter()
@@ -120,6 +120,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetCategoriesList, "GetCategoriesList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetCategoriesList = Nothing
                     ' The connection is closed on both paths. Close on a connection that never
                     ' opened does nothing, so a failed Open also ends up here.
                     objConnection.Close()
@@ -154,6 +155,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetProductList, "GetProductList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetProductList = Nothing
                     objConnection.Close()
                     Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
                     Throw excpWhere
@@ -187,6 +189,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetEmployeeList, "GetEmployeeList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetEmployeeList = Nothing
                     objConnection.Close()
                     Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
                     Throw excpWhere
@@ -216,6 +219,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetCustomerList, "GetCustomerList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetCustomerList = Nothing
                     objConnection.Close()
                     Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
                     Throw excpWhere
@@ -246,6 +250,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetSupplierList, "GetSupplierList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetSupplierList = Nothing
                     objConnection.Close()
                     Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
                     Throw excpWhere
@@ -277,6 +282,7 @@ Namespace NorthWindQueryObjects
                     objDataAdapter.Fill(mobjDSGetShipperList, "GetShipperList")
                     objConnection.Close()
                 Catch excp As Exception
+                    mobjDSGetShipperList = Nothing
                     objConnection.Close()
                     Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
                     Throw excpWhere

@@ -271,7 +271,7 @@ Namespace NorthWindQueryObjects
 								Call Update(objRow, cn, trans, CXUpdateType.cxuDelete)
 						End Select
 					Next objRow
-				Catch
+				Catch When obj.Tables("OrderDetailColor") Is Nothing
 				End Try
 
 				trans.Commit()

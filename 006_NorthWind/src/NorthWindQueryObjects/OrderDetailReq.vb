@@ -289,6 +289,7 @@ Namespace NorthWindQueryObjects
                     strSQL = strSQL & Replace(Me.WhereClause("Order Details", cm), " WHERE ", " AND ", 1, 1) & ")"
                     cm.CommandText = strSQL
                     cm.ExecuteNonQuery()
+                    cm.Parameters.Clear()
                     ' Delete any Color Child rows
                     strSQL = "DELETE FROM [Order Detail Color] WHERE EXISTS (SELECT * FROM [Order Details] " & _
                         "WHERE [Order Details].OrderID = [Order Detail Color].OrderID AND " & _
@@ -296,6 +297,7 @@ Namespace NorthWindQueryObjects
                     strSQL = strSQL & Replace(Me.WhereClause("Order Details", cm), " WHERE ", " AND ", 1, 1) & ")"
                     cm.CommandText = strSQL
                     cm.ExecuteNonQuery()
+                    cm.Parameters.Clear()
                 End If
                 ' Parent Rows
                 strSQL = "DELETE FROM [Order Details] "
@@ -393,7 +395,7 @@ Namespace NorthWindQueryObjects
                                 Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("OrderDetail") Is Nothing
                 End Try
                 Try
                     objRows = obj.Tables("OrderDetailSN").Rows
@@ -409,7 +411,7 @@ Namespace NorthWindQueryObjects
                                 clsSNReq.Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("OrderDetailSN") Is Nothing
                 End Try
                 Try
                     objRows = obj.Tables("OrderDetailColor").Rows()
@@ -425,7 +427,7 @@ Namespace NorthWindQueryObjects
                                 clsColorReq.Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("OrderDetailColor") Is Nothing
                 End Try
                 trans.Commit()
                 cn.Close()

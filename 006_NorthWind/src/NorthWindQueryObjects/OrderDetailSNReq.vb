@@ -253,7 +253,7 @@ Public Class OrderDetailSNReq
                             Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("OrderDetailSN") Is Nothing
             End Try
 
             trans.Commit()

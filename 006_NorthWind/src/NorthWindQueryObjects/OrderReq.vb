@@ -296,7 +296,7 @@ Public Class OrderReq
                             Update(row, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("Order") Is Nothing
             End Try
             Try
                 Dim reqOrderDetail As New OrderDetailReq("")
@@ -310,7 +310,7 @@ Public Class OrderReq
                             reqOrderDetail.Update(row, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("OrderDetail") Is Nothing
             End Try
             trans.Commit()
             cn.Close()

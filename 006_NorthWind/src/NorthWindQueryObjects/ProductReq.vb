@@ -298,6 +298,7 @@ Namespace NorthWindQueryObjects
                         "Products", cmd) & ")"
                     cmd.CommandText = strSQL
                     cmd.ExecuteNonQuery()
+                    cmd.Parameters.Clear()
                 End If
                 strSQL = "DELETE FROM Products "
                 strSQL = strSQL & Me.WhereClause( _
@@ -371,9 +372,8 @@ Namespace NorthWindQueryObjects
             Try
                 cn.Open()
                 trans = cn.BeginTransaction(System.Data.IsolationLevel.ReadCommitted)
-                ' If either table is missing, the empty Catch lets the save continue with the next
-                ' table. An error in a row update is also caught here, so the rest of that table
-                ' is skipped and the commit still runs.
+                ' If either table is missing, the Catch lets the save continue with the next
+                ' table. An error in a row update rolls the whole save back.
                 Try
                     objRows = obj.Tables("Product").Rows
                     For Each objRow In objRows
@@ -388,7 +388,7 @@ Namespace NorthWindQueryObjects
                                 Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("Product") Is Nothing
                 End Try
                 Try
                     objRows = obj.Tables("OrderDetail").Rows
@@ -405,7 +405,7 @@ Namespace NorthWindQueryObjects
                                 objreqOrderDetail.Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                         End Select
                     Next
-                Catch
+                Catch When obj.Tables("OrderDetail") Is Nothing
                 End Try
                 trans.Commit()
                 cn.Close()

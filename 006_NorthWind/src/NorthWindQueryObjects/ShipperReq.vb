@@ -249,7 +249,7 @@ Public Class ShipperReq
                             Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("Shipper") Is Nothing
             End Try
             trans.Commit()
             cn.Close()

@@ -283,7 +283,7 @@ Public Class SupplierReq
                             Update(objRow, cn, trans, CXUpdateType.cxuDelete)
                     End Select
                 Next
-            Catch
+            Catch When obj.Tables("Supplier") Is Nothing
             End Try
             trans.Commit()
             cn.Close()
