@@ -141,6 +141,7 @@ Public Class frmMain
             ' After an error, the function returns False.
             MsgBox(ex.Message)
         End Try
+        f.Dispose()
     End Function
 
 

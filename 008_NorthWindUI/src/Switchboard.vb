@@ -72,6 +72,7 @@ Public Class Switchboard
                 objTask = New ExplorerBarItem
                 objTask.Text = mobjApp.LoadResString(objObjectLayout.Caption)
 
+                objFormatStyle = Nothing
                 strFormatStyle = objObjectLayout.FormatName
                 If strFormatStyle <> "" Then
                     objFormatStyle = CType(objLay.FormatStyles.Item(strFormatStyle), CXFormatStyle)
@@ -80,6 +81,7 @@ Public Class Switchboard
                 ' Tries the BMPIcon bitmap with magenta made transparent, then the Icon; if
                 ' both fail, the item gets no image.
                 If Not (objFormatStyle Is Nothing) Then
+                    objPic = Nothing
                     Try
                         objPic = CType(mobjApp.LoadResBMP(objFormatStyle.BMPIcon), Bitmap)
                         objPic.MakeTransparent(System.Drawing.Color.Magenta)

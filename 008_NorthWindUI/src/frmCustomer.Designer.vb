@@ -196,31 +196,31 @@ Partial Class frmCustomer
         '
         'mskFax
         '
-        Me.mskFax.Location = New System.Drawing.Point(130, 2)
+        Me.mskFax.Location = New System.Drawing.Point(138, 85)
         Me.mskFax.Name = "mskFax"
         Me.mskFax.Size = New System.Drawing.Size(225, 21)
         Me.mskFax.TabIndex = 12
         '
         'lblFax
         '
-        Me.lblFax.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblFax.Location = New System.Drawing.Point(10, 88)
         Me.lblFax.Name = "lblFax"
-        Me.lblFax.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblFax.Size = New System.Drawing.Size(121, 17)
         Me.lblFax.TabIndex = 2097184
         Me.lblFax.Text = "Fax"
         '
         'mskPhone
         '
-        Me.mskPhone.Location = New System.Drawing.Point(130, 2)
+        Me.mskPhone.Location = New System.Drawing.Point(138, 281)
         Me.mskPhone.Name = "mskPhone"
         Me.mskPhone.Size = New System.Drawing.Size(225, 21)
         Me.mskPhone.TabIndex = 19
         '
         'lblPhone
         '
-        Me.lblPhone.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblPhone.Location = New System.Drawing.Point(10, 284)
         Me.lblPhone.Name = "lblPhone"
-        Me.lblPhone.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblPhone.Size = New System.Drawing.Size(121, 17)
         Me.lblPhone.TabIndex = 2097184
         Me.lblPhone.Text = "Phone"
         '
@@ -241,14 +241,14 @@ Partial Class frmCustomer
         '
         'txtRegion
         '
-        Me.txtRegion.Location = New System.Drawing.Point(138, 237)
+        Me.txtRegion.Location = New System.Drawing.Point(138, 259)
         Me.txtRegion.Name = "txtRegion"
         Me.txtRegion.Size = New System.Drawing.Size(225, 21)
         Me.txtRegion.TabIndex = 24
         '
         'lblRegion
         '
-        Me.lblRegion.Location = New System.Drawing.Point(10, 240)
+        Me.lblRegion.Location = New System.Drawing.Point(10, 262)
         Me.lblRegion.Name = "lblRegion"
         Me.lblRegion.Size = New System.Drawing.Size(121, 17)
         Me.lblRegion.TabIndex = 23
@@ -256,61 +256,61 @@ Partial Class frmCustomer
         '
         'mskPhone2
         '
-        Me.mskPhone2.Location = New System.Drawing.Point(130, 2)
+        Me.mskPhone2.Location = New System.Drawing.Point(138, 303)
         Me.mskPhone2.Name = "mskPhone2"
         Me.mskPhone2.Size = New System.Drawing.Size(225, 21)
         Me.mskPhone2.TabIndex = 20
         '
         'lblPhone2
         '
-        Me.lblPhone2.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblPhone2.Location = New System.Drawing.Point(10, 306)
         Me.lblPhone2.Name = "lblPhone2"
-        Me.lblPhone2.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblPhone2.Size = New System.Drawing.Size(121, 17)
         Me.lblPhone2.TabIndex = 2097184
         Me.lblPhone2.Text = "Phone 2"
         '
         'mskFax2
         '
-        Me.mskFax2.Location = New System.Drawing.Point(130, 2)
+        Me.mskFax2.Location = New System.Drawing.Point(138, 107)
         Me.mskFax2.Name = "mskFax2"
         Me.mskFax2.Size = New System.Drawing.Size(225, 21)
         Me.mskFax2.TabIndex = 13
         '
         'lblFax2
         '
-        Me.lblFax2.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblFax2.Location = New System.Drawing.Point(10, 110)
         Me.lblFax2.Name = "lblFax2"
-        Me.lblFax2.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblFax2.Size = New System.Drawing.Size(121, 17)
         Me.lblFax2.TabIndex = 2097184
         Me.lblFax2.Text = "Fax 2"
         '
         'mskCellPhone
         '
-        Me.mskCellPhone.Location = New System.Drawing.Point(130, 2)
+        Me.mskCellPhone.Location = New System.Drawing.Point(138, 325)
         Me.mskCellPhone.Name = "mskCellPhone"
         Me.mskCellPhone.Size = New System.Drawing.Size(225, 21)
         Me.mskCellPhone.TabIndex = 21
         '
         'lblCellPhone
         '
-        Me.lblCellPhone.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblCellPhone.Location = New System.Drawing.Point(10, 328)
         Me.lblCellPhone.Name = "lblCellPhone"
-        Me.lblCellPhone.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblCellPhone.Size = New System.Drawing.Size(121, 17)
         Me.lblCellPhone.TabIndex = 2097184
         Me.lblCellPhone.Text = "Cell Phone"
         '
         'mskCellPhone2
         '
-        Me.mskCellPhone2.Location = New System.Drawing.Point(130, 2)
+        Me.mskCellPhone2.Location = New System.Drawing.Point(138, 347)
         Me.mskCellPhone2.Name = "mskCellPhone2"
         Me.mskCellPhone2.Size = New System.Drawing.Size(225, 21)
         Me.mskCellPhone2.TabIndex = 22
         '
         'lblCellPhone2
         '
-        Me.lblCellPhone2.Location = New System.Drawing.Point(139812, 139812)
+        Me.lblCellPhone2.Location = New System.Drawing.Point(10, 350)
         Me.lblCellPhone2.Name = "lblCellPhone2"
-        Me.lblCellPhone2.Size = New System.Drawing.Size(139812, 139812)
+        Me.lblCellPhone2.Size = New System.Drawing.Size(121, 17)
         Me.lblCellPhone2.TabIndex = 2097184
         Me.lblCellPhone2.Text = "Cell Phone 2"
         '
@@ -339,7 +339,7 @@ Partial Class frmCustomer
         Me.ContactInformation__.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtContactName, Me.lblContactName, Me.txtContactTitle, Me.lblContactTitle, Me.mskFax, Me.lblFax, Me.mskFax2, Me.lblFax2})
         Me.ContactInformation__.Location = New System.Drawing.Point(10, 120)
         Me.ContactInformation__.Name = "ContactInformation__"
-        Me.ContactInformation__.Size = New System.Drawing.Size(381, 91)
+        Me.ContactInformation__.Size = New System.Drawing.Size(381, 135)
         Me.ContactInformation__.TabIndex = 11
         Me.ContactInformation__.TabStop = False
         Me.ContactInformation__.Text = "Contact Information"

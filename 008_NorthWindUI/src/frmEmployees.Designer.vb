@@ -177,13 +177,13 @@
         '
         'dtpBirthDate
         '
-        Me.dtpBirthDate.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpBirthDate.Format = System.Windows.Forms.DateTimePickerFormat.[Long]
         Me.dtpBirthDate.Location = New System.Drawing.Point(138, 118)
         Me.dtpBirthDate.Name = "dtpBirthDate"
         Me.dtpBirthDate.Size = New System.Drawing.Size(225, 21)
         Me.dtpBirthDate.ShowCheckBox = True
-        Me.dtpBirthDate.ShowUpDown = True
-        Me.dtpBirthDate.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpBirthDate.ShowUpDown = False
+        Me.dtpBirthDate.Format = System.Windows.Forms.DateTimePickerFormat.[Long]
         Me.dtpBirthDate.TabIndex = 12
         '
         'lblBirthDate

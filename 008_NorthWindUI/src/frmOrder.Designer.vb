@@ -216,13 +216,13 @@ Partial Class frmOrder
         '
         'dtpShippedDate
         '
-        Me.dtpShippedDate.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpShippedDate.Format = System.Windows.Forms.DateTimePickerFormat.[Long]
         Me.dtpShippedDate.Location = New System.Drawing.Point(101, 23)
         Me.dtpShippedDate.Name = "dtpShippedDate"
         Me.dtpShippedDate.Size = New System.Drawing.Size(225, 21)
         Me.dtpShippedDate.ShowCheckBox = True
-        Me.dtpShippedDate.ShowUpDown = True
-        Me.dtpShippedDate.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpShippedDate.ShowUpDown = False
+        Me.dtpShippedDate.Format = System.Windows.Forms.DateTimePickerFormat.[Long]
         Me.dtpShippedDate.TabIndex = 11
         '
         'lblShippedDate

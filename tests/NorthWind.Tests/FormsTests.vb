@@ -135,6 +135,20 @@ Public Class FormsTests
     Public Shared Sub EditSaveCancelRefresh()
         Dim frm As Form = OpenForm("Customer")
         Assert.Equal("030-0074322", Ctl(frm, "mskPhone2").Text)
+        ' Each caption stands left of its box on the box's row, and no box lies over another control.
+        Dim colAll As New List(Of Control)
+        Dim Walk As Action(Of Control) = Sub(p)
+                                             For Each c As Control In p.Controls
+                                                 colAll.Add(c)
+                                                 Walk(c)
+                                             Next
+                                         End Sub
+        Walk(frm)
+        For Each lbl As Control In colAll.Where(Function(c) c.Name.StartsWith("lbl"))
+            Dim box As Control = colAll.Single(Function(c) c IsNot lbl AndAlso c.Parent Is lbl.Parent AndAlso c.Name.Substring(3) = lbl.Name.Substring(3))
+            Assert.True(lbl.Right <= box.Left AndAlso lbl.Top >= box.Top AndAlso lbl.Top < box.Top + box.Height \ 2, lbl.Name)
+            Assert.False(colAll.Any(Function(c) c IsNot box AndAlso c.Parent Is box.Parent AndAlso c.Bounds.IntersectsWith(box.Bounds)), box.Name)
+        Next
         Tool("Edit")
         Type(frm, "txtCity", "Hamburg")
         Tool("Save")
@@ -284,6 +298,10 @@ Public Class FormsTests
         Assert.Equal("GREAL", Ctl(frm, "cpfCustomerID").Text)
         Tool("Save")
         Assert.Equal("GREAL", Db("Order", "OrderID", 1)("CustomerID"))
+        ' Date pickers show the date they hold.
+        For Each dtp As DateTimePicker In {Ctl(frm, "dtpShippedDate"), Ctl(OpenForm("Employees"), "dtpBirthDate")}
+            Assert.Contains(dtp.Value.Year.ToString, dtp.Text)
+        Next
     End Sub
 
     <Fact>
