@@ -75,6 +75,9 @@ Public Class WinLibTests
                 Return DataSource
             End Get
         End Property
+        Public Sub FormatBox(ByVal txt As TextBox, ByVal strName As String)
+            FormatControl(txt, strName)
+        End Sub
     End Class
 
     Private Shared Function Products() As DataSet
@@ -110,6 +113,9 @@ Public Class WinLibTests
         f.Navigate(CXRecordNavigation.rnPosition, 9)
         f.Navigate(CXRecordNavigation.rnPrev)
         Assert.True(f.BOF)
+        ' One past the last row is no row either.
+        f.Navigate(CXRecordNavigation.rnPosition, 3)
+        Assert.True(f.BOF)
     End Sub
 
     <Fact>
@@ -122,6 +128,10 @@ Public Class WinLibTests
         f.CancelChanges()
         Assert.False(f.IsDirty)
         Assert.Equal(1, f.Data.Tables(0).Rows(0)("CategoryID"))
+        ' A field the layout leaves editable can be typed in.
+        Dim txt As New TextBox
+        f.FormatBox(txt, "ProductID")
+        Assert.True(txt.Enabled)
     End Sub
 
     <Fact>

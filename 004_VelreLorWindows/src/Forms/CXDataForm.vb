@@ -127,7 +127,7 @@ Inherits CXWinFormBase
 
             End Try
         ' Read Only
-        vaArg(0) = fld.FieldReadOnly
+        vaArg(0) = Not fld.FieldReadOnly
             EditControl.GetType.InvokeMember("Enabled", System.Reflection.BindingFlags.SetProperty, Nothing, EditControl, vaArg)
 
             ' In VB an empty string compares equal to vbNullString, so both an empty name and

@@ -48,7 +48,7 @@ Public Class CXMdiChildForm
                     mlngPos = mlngPos - 1
                 End If
             Case CXRecordNavigation.rnPosition
-                If lngPos >= 0 And lngPos <= DataSource.Tables(0).DefaultView.Count Then
+                If lngPos >= 0 And lngPos < DataSource.Tables(0).DefaultView.Count Then
                     mlngPos = lngPos
                 End If
         End Select

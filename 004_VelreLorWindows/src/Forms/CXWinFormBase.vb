@@ -237,12 +237,14 @@ Public Class CXWinFormBase
         ' Mono cancels the close when a box cannot be written back, such as an empty number; the
         ' question below decides.
         e.Cancel = False
-        ' Yes saves and closes, No closes without saving, and Cancel keeps the form open.
+        ' Yes saves and closes, No closes without saving, and Cancel keeps the form open. A save
+        ' that fails leaves the form dirty, and open with its edits.
         If IsDirty Then
             strMsg = MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question
             intResponse = MsgBox(mobjApp.LoadResString("ID_msg_RecordChanged"), strMsg, mobjApp.ApplicationName)
             If intResponse = MsgBoxResult.Yes Then
                 AcceptChanges()
+                e.Cancel = IsDirty
             ElseIf intResponse = MsgBoxResult.Cancel Then
                 e.Cancel = True
             End If
