@@ -180,6 +180,9 @@ Public Class WinLibTests
             If intButton = 0 Then Assert.Equal("", f.Controls("pnlMain").Controls(0).Controls(2).Text)
         Next
         tmr.Stop()
+        ' The saved filter holds its XML and nothing after it; one page comes back as one flat set.
+        Assert.DoesNotContain(CByte(0), CType(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VelreLorGenerated\WinLibTests\Filters\Product").GetValue("Seven"), Byte()))
+        Assert.False(f.GetFilters.IsCollection)
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\VelreLorGenerated\WinLibTests")
         Assert.Equal("7", f.Controls("pnlMain").Controls(0).Controls(2).Text)
         f.Hide()

@@ -31,7 +31,7 @@ Partial Public Class frmSearch
 
         Dim objrow As DataRow
         Dim objFilters As New CXFilters
-        If mobjDS.Tables.Count = 0 Then
+        If mobjDS.Tables.Count = 1 Then
             For Each objrow In mobjDS.Tables(0).Rows
                 Dim objFilter As New CXRangeFilter
                 objFilter.ColumnName = objrow(0)
@@ -421,7 +421,8 @@ Partial Public Class frmSearch
             mobjDS.WriteXml(ms, XmlWriteMode.WriteSchema)
 
             rk = Registry.CurrentUser.CreateSubKey(GetPath)
-            rk.SetValue(mstrFilterName, ms.GetBuffer)
+            rk.SetValue(mstrFilterName, ms.ToArray)
+            rk.Close()
 
         End If
     End Sub
@@ -444,6 +445,7 @@ Partial Public Class frmSearch
             Initialize(mobjApp, mstrObjectName, GetFilters)
 
         End If
+        rk.Close()
     End Sub
 
     Private Sub DeleteRuntimeControls()
