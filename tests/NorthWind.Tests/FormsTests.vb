@@ -404,7 +404,14 @@ Public Class FormsTests
         Dim Picture As Func(Of Object) = Function() Db("Category", "CategoryID", 1)("Picture")
         Tool("Edit")
         Answers.Enqueue(Sub(d) OpenFile(d, strFile))
-        PressIn(pic, "tbMain", 0)
+        ' A file the user may only read: root writes past its mode bits, not past the immutable flag.
+        Dim Chattr As Action(Of String) = Sub(s) Process.Start(New ProcessStartInfo("chattr", s & " """ & strFile & """") With {.UseShellExecute = False}).WaitForExit()
+        Chattr("+i")
+        Try
+            PressIn(pic, "tbMain", 0)
+        Finally
+            Chattr("-i")
+        End Try
         Tool("Save")
         Assert.Equal(New Bitmap(strFile).Size, New Bitmap(New MemoryStream(CType(Picture(), Byte()))).Size)
         Tool("Browse")
@@ -414,6 +421,8 @@ Public Class FormsTests
         PressIn(pic, "tbMain", 2)
         Tool("Save")
         Assert.IsType(Of DBNull)(Picture())
+        ' Copy with no picture shown leaves the cut one on the clipboard.
+        PressIn(pic, "tbMain", 3)
         PressIn(pic, "tbMain", 4)
         Tool("Save")
         Assert.IsType(Of Byte())(Picture())

@@ -31,7 +31,7 @@ Public Class CXPicture
                 ' RawFormat keeps the format the image was decoded from, so a loaded JPEG goes
                 ' back as JPEG bytes.
                 bm.Save(ms, bm.RawFormat)
-                Value = ms.GetBuffer
+                Value = ms.ToArray
             Catch
             End Try
         End Get
@@ -105,10 +105,10 @@ Public Class CXPicture
                 ClearImage()
             Case "Cut"
                 'Cut picture
-                Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
+                If Not PictureBox1.Image Is Nothing Then Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
                 ClearImage()
             Case "Copy"
-                Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
+                If Not PictureBox1.Image Is Nothing Then Clipboard.SetDataObject(New DataObject(PictureBox1.Image), False)
             Case "Paste"
                 PasteImage()
         End Select
@@ -147,7 +147,7 @@ Public Class CXPicture
                 ' The flag is set only around this assignment, so only this user action writes to
                 ' the record.
                 mblnChanged = True
-                Me.Value = ms.GetBuffer
+                Me.Value = ms.ToArray
                 mblnChanged = False
             End If
         Catch objExcept As Exception
@@ -171,10 +171,11 @@ Public Class CXPicture
             'Display the dialog to the user.
             If .ShowDialog = DialogResult.OK Then
 
-                fs = New FileStream(.FileName, FileMode.Open)
+                fs = New FileStream(.FileName, FileMode.Open, FileAccess.Read)
 
                 ReDim bytImage(CInt(fs.Length))
                 fs.Read(bytImage, 0, fs.Length)
+                fs.Close()
 
                 mblnChanged = True
 
