@@ -114,6 +114,8 @@ Public Class DataGridComboBoxColumn
         Dim ForeBrush As Brush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
 
         PaintText(g, Bounds, Text, CurForeBrush, ForeBrush, AlignToRight)
+        CurForeBrush.Dispose()
+        ForeBrush.Dispose()
     End Sub
 
     Private Sub PaintText(ByVal g As Graphics, ByVal TextBounds As Rectangle, ByVal Text As String, ByVal BackBrush As Brush, ByVal ForeBrush As Brush, ByVal AlignToRight As Boolean)
@@ -138,6 +140,7 @@ Public Class DataGridComboBoxColumn
 
         r.Offset(0, yMargin)
         r.Height = (r.Height - yMargin)
+        stringBounds = r
 
         g.DrawString(Text, Me.DataGridTableStyle.DataGrid.Font, ForeBrush, stringBounds, sf)
         sf.Dispose()
@@ -165,8 +168,12 @@ Public Class DataGridComboBoxColumn
             ' nothing is written.
             If NullText.Equals(s_Val) Then
                 s_Val = Convert.DBNull
-                If (NullText.Equals(Me.OldVal)) Then Return True
-            ElseIf Not NullText.Equals(OldVal) AndAlso String.Compare(CStr(OldVal), CStr(s_Val)) = 0 Then
+                If (NullText.Equals(Me.OldVal)) Then
+                    EndEdit()
+                    Return True
+                End If
+            ElseIf Not NullText.Equals(OldVal) AndAlso String.Compare(OldVal & "", s_Val & "") = 0 Then
+                EndEdit()
                 Return True
             End If
             SetColumnValueAtRow(DataSource, RowNum, s_Val)
@@ -240,9 +247,10 @@ Public Class DataGridComboBoxColumn
         Dim str As String = GetText(Value)
 
         While (pos <> -1)
-            pos = str.IndexOf("r\n", (pos + 1))
+            pos = str.IndexOf(vbCrLf, (pos + 1))
             newlines += 1
         End While
+        Return Me.DataGridTableStyle.DataGrid.Font.Height * newlines + yMargin
 
     End Function
 

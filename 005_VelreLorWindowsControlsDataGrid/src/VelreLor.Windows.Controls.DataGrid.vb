@@ -274,6 +274,7 @@ Public Class DataGridImageColumn
             Dim objBit As Bitmap = New Bitmap(objMemStream)
             ' The image is stretched to the full cell, ignoring its aspect ratio.
             g.DrawImage(objBit, Bounds)
+            objBit.Dispose()
 
         End If
     End Sub ' PaintImage
@@ -436,7 +437,8 @@ Public Class DataGridImageColumn
                 Dim objMemStream As MemoryStream = New MemoryStream()
                 ' Re-encodes in the file's own format, taken from RawFormat.
                 objBit.Save(objMemStream, objBit.RawFormat)
-                Me.NewVal = objMemStream.GetBuffer
+                Me.NewVal = objMemStream.ToArray
+                objBit.Dispose()
                 ' Set only after the bytes are ready, so a failed load never marks a change.
                 mblnChanged = True
             Catch excp As Exception

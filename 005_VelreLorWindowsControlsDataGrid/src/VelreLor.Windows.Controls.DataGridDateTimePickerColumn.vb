@@ -184,11 +184,11 @@ Public Class DataGridDateTimePickerColumn
 
     Protected Overrides Sub UpdateUI(ByVal Source As CurrencyManager, _
             ByVal RowNum As Integer, ByVal InstantText As String)
-        ' Loads the row's value first; any typed text then replaces it.
+        ' Loads the row's value first; typed text that is a date then replaces it.
         mobjDTP.ValueEx = GetColumnValueAtRow(Source, RowNum)
-        If InstantText IsNot Nothing Then
-            ' CType parses the string with the current culture and throws on text that is not
-            ' a date.
+        If InstantText IsNot Nothing AndAlso IsDate(InstantText) Then
+            ' CType parses the string with the current culture. Text that is not yet a whole
+            ' date, such as a first typed digit, leaves the row's value.
             mobjDTP.ValueEx = CType(InstantText, Date)
         End If
     End Sub 'UpdateUI
@@ -248,9 +248,10 @@ Public Class DataGridDateTimePickerColumn
             mobjDTP.Visible = False
         End If
 
-        ' Set after placement. Typed text, parsed as in UpdateUI, overrides the stored value.
+        ' Set after placement. Typed text that is a date, parsed as in UpdateUI, overrides the
+        ' stored value.
         mobjDTP.ValueEx = OldVal
-        If instantText IsNot Nothing Then
+        If instantText IsNot Nothing AndAlso IsDate(instantText) Then
             mobjDTP.ValueEx = CType(instantText, Date)
         End If
         ' Mirrors the grid's right-to-left setting.
@@ -377,6 +378,8 @@ Public Class DataGridDateTimePickerColumn
         Dim ForeBrush As Brush = New SolidBrush(DataGridTableStyle.ForeColor)
 
         PaintText(g, Bounds, Text, BackBrush, ForeBrush, AlignToRight)
+        BackBrush.Dispose()
+        ForeBrush.Dispose()
 
     End Sub ' PaintText
 

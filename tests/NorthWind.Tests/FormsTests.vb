@@ -441,6 +441,14 @@ Public Class FormsTests
         gd.CurrentCell = New DataGridCell(0, 0)
         Tool("Save")
         Assert.Equal(1, CInt(Db("Order", "OrderID", 3)("EmployeeID")))
+        ' A lookup cell that was empty takes the item chosen.
+        gd = CType(Ctl(OpenList("Employees"), "gdList"), System.Windows.Forms.DataGrid)
+        Tool("Edit")
+        gd.CurrentCell = New DataGridCell(0, 16)
+        gd.Controls.OfType(Of ComboBox).Single(Function(c) c.Visible).SelectedValue = 2
+        gd.CurrentCell = New DataGridCell(1, 0)
+        Tool("Save")
+        Assert.Equal(2, CInt(Db("Employees", "EmployeeID", 1)("ReportsTo")))
         gd = CType(Ctl(OpenList("Category"), "gdList"), System.Windows.Forms.DataGrid)
         Tool("Edit")
         Dim strFile As String = Path.Combine(Dir, "FormsData", "picture.bmp")

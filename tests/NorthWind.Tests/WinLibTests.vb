@@ -203,6 +203,14 @@ Public Class WinLibTests
         Assert.IsType(Of DataGridDateTimePickerColumn)(cols("Added"))
         Assert.IsType(Of DataGridImageColumn)(cols("Picture"))
         Assert.Equal("T:C_CategoryID", cols("CategoryID").HeaderText)
+
+        ' A lookup cell of two lines asks for a taller row than one of one line.
+        Dim fl As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Height As Func(Of String, Integer) = Function(s) CInt(GetType(DataGridComboBoxColumn).GetMethod("GetPreferredHeight", fl).Invoke(cols("CategoryID"), {g.CreateGraphics, s}))
+        Assert.True(0 < Height("One") And Height("One") < Height("One" & vbCrLf & "Two"))
+        ' A date cell whose edit begins with a typed digit keeps its date.
+        GetType(DataGridDateTimePickerColumn).GetMethod("Edit", fl, Nothing, {GetType(CurrencyManager), GetType(Integer), GetType(Rectangle), GetType(Boolean), GetType(String), GetType(Boolean)}, Nothing).Invoke(cols("Added"), {g.BindingContext(g.DataSource), 0, New Rectangle(0, 0, 100, 20), False, "1", True})
+        Assert.Equal(Date.Today, g.Controls.OfType(Of DateTimePicker).Single.Value.Date)
     End Sub
 
     <Fact>
