@@ -136,14 +136,7 @@ Public Class FormsTests
         Dim frm As Form = OpenForm("Customer")
         Assert.Equal("030-0074322", Ctl(frm, "mskPhone2").Text)
         ' Each caption stands left of its box on the box's row, and no box lies over another control.
-        Dim colAll As New List(Of Control)
-        Dim Walk As Action(Of Control) = Sub(p)
-                                             For Each c As Control In p.Controls
-                                                 colAll.Add(c)
-                                                 Walk(c)
-                                             Next
-                                         End Sub
-        Walk(frm)
+        Dim colAll As List(Of Control) = All(frm).ToList
         For Each lbl As Control In colAll.Where(Function(c) c.Name.StartsWith("lbl"))
             Dim box As Control = colAll.Single(Function(c) c IsNot lbl AndAlso c.Parent Is lbl.Parent AndAlso c.Name.Substring(3) = lbl.Name.Substring(3))
             Assert.True(lbl.Right <= box.Left AndAlso lbl.Top >= box.Top AndAlso lbl.Top < box.Top + box.Height \ 2, lbl.Name)
@@ -195,6 +188,16 @@ Public Class FormsTests
         Tool("Close")
         Assert.Equal(F.LoadResString("ID_msg_RecordChanged"), Messages.Single)
         Assert.Equal("Leipzig", Db("Customer", "CustomerID", "ALFKI")("City"))
+        ' A save that fails (a key already stored) keeps the form open with its edits.
+        frm = OpenForm("Customer")
+        Tool("Edit")
+        Type(frm, "txtCustomerID", "BONAP")
+        Answers.Enqueue(Sub(m) m.Controls.OfType(Of Button).Single(Function(b) b.Text = "Yes").PerformClick())
+        Answers.Enqueue(Sub(m) m.Controls.OfType(Of Button).Single.PerformClick())
+        Tool("Close")
+        Assert.Equal(3, Messages.Count)
+        Assert.False(frm.IsDisposed)
+        Assert.Equal("BONAP", Ctl(frm, "txtCustomerID").Text)
     End Sub
 
     Private Shared Sub Search(ByVal frmSearch As Form, ByVal strCaption As String, ByVal strValue As String)

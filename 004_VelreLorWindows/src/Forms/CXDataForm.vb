@@ -254,6 +254,7 @@ Inherits CXWinFormBase
                 RefreshData(True)
                 If DataSource.Tables.Count > 1 Then mintFormAttributes = mintFormAttributes Or CXFormAttributes.faHasChildForms
                 Format()
+                Editable = False
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
