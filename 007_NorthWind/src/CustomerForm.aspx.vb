@@ -197,6 +197,7 @@ Public Class CustomerForm
             Customer___CellPhone2X.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Cell Phone 2")
         End If
 
+        objOrderReq = mobjReq
         Return objOrderReq
     End Function
 

@@ -141,6 +141,7 @@ Public Class OrderDetailSNForm
         If Not mobjDS.Tables(0).Rows(0).IsNull("OrderID") Then
             OrderDetailSN___OrderIDX.Text = CType(mobjDS.Tables(0).DefaultView(0).Item("OrderID"), String)
         End If
+        objReq = mobjReq
         Return objReq
     End Function
 

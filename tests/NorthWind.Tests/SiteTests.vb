@@ -51,6 +51,13 @@ Public Class SiteFixture
         Next
     End Sub
 
+    ''' <summary>
+    ''' Runs a statement on the site's database, as the Windows program may write to it.
+    ''' </summary>
+    Public Sub Execute(ByVal strSql As String)
+        Process.Start("sqlite3", """" & Path.Combine(mstrRoot, "Data", "nwind.mdb") & """ """ & strSql & """").WaitForExit()
+    End Sub
+
     Private Shared Sub Copy(ByVal strFrom As String, ByVal strTo As String)
         Directory.CreateDirectory(strTo)
         For Each strFile As String In Directory.GetFiles(strFrom)
@@ -191,12 +198,14 @@ Public Class SiteTests
 
     <Fact>
     Public Sub SearchFiltersTheList()
+        mobjSite.Execute("UPDATE Shippers SET CompanyName = 'Federal Shipping <FS>' WHERE ShipperID = 3")
         Dim objPage As SiteBrowser = Open("Order.aspx")
 
         objPage.Click("Switchboard", "Search")
+        Assert.Contains("<None> Federal Shipping <FS> Speedy Express", objPage.Text)
         objPage.Post("cxsSearch", "search", "ShipCity_Value1", "Berlin")
 
-        Assert.Contains("Obere Str. 57 Berlin", objPage.Text)
+        Assert.Contains("Federal Shipping <FS> 32.38 Alfreds Futterkiste Obere Str. 57 Berlin", objPage.Text)
         Assert.DoesNotContain("Eugene", objPage.Text)
     End Sub
 

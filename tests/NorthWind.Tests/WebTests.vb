@@ -94,6 +94,34 @@ Public Class WebTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' A page whose grid is sorted by a click on a column header.
+    ''' </summary>
+    Private Class SortPage
+        Inherits CXWebFormBase
+
+        Public Sub Sort(ByVal objGrid As DataGrid, ByVal strSortExpression As String)
+            ProcessSortExpression(objGrid, strSortExpression)
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub FirstSortMarksItsColumnAndLeavesTheCaptionsOfUnsortableColumns()
+        Dim objGrid As New DataGrid
+        Dim objColumn As New BoundColumn
+
+        objGrid.Columns.Add(New EditCommandColumn)
+        objGrid.Columns(0).HeaderText = "Change"
+        objColumn.HeaderText = "City"
+        objColumn.SortExpression = "ShipCity"
+        objGrid.Columns.Add(objColumn)
+
+        Call New SortPage().Sort(objGrid, "ShipCity")
+
+        Assert.Equal("Change", objGrid.Columns(0).HeaderText)
+        Assert.Equal("City<span style=""font-family:webdings;font-size:X-Small;""> 5</span>", objGrid.Columns(1).HeaderText)
+    End Sub
+
     <Fact>
     Public Sub ProxyCreatesTheRequestObjectOverTheDatabase()
         Dim objReq As Object = mobjProxy.CreateObjectEx("Shipper")

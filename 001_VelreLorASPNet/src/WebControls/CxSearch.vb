@@ -125,6 +125,9 @@ Namespace WebControls
             Dim valueHtml As String
             Dim lgCounter As Integer
 
+            ' A search postback renames the filters to their database names, so the rows are built
+            ' from the layout again.
+            mobjFilters = Nothing
             InitializeFilters()
 
             table &= "<tr>"
@@ -187,8 +190,8 @@ Namespace WebControls
             html = "<SELECT Name=""" & strColName & "Value%%"" style=""WIDTH: 100%"">"
             html &= "<Option Value=""-99999"">&lt;None&gt;</Option>"
             For Each rowObj In lookupDs.Tables(0).Rows
-                html &= "<Option Value=""" & rowObj(0) & _
-                           """>" & rowObj(1) & "</Option>"
+                html &= "<Option Value=""" & HttpUtility.HtmlEncode(rowObj(0)) & _
+                           """>" & HttpUtility.HtmlEncode(rowObj(1)) & "</Option>"
             Next
             html &= "</SElECT>"
             Return html

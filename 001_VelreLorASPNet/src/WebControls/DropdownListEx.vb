@@ -71,7 +71,7 @@ Namespace WebControls
                 dsView.RowFilter = "[" & DataValueField & "]='" & CStr("" & SelectedValue).Replace("'", "''") & "'"
                 With dsView
                     If .Count > 0 Then
-                        writer.Write(.Item(0).Item(DataTextField))
+                        writer.Write(HttpUtility.HtmlEncode(.Item(0).Item(DataTextField)))
                     End If
                 End With
 

@@ -67,6 +67,7 @@ Namespace WebForm
 			' The loaded data is kept in mobjDS for the page to bind.
 			mobjDS = mobjReq.LoadDataSet()
 
+			Return mobjReq
 		End Function
 
 		Public Sub LoadLookup(ByVal sender As Object, ByVal e As EventArgs)
@@ -155,7 +156,7 @@ Namespace WebForm
 				objDataGridColumn = objGrid.Columns(i)
 				' If the previously sorted column is sorted again, its arrow is replaced and the
 				' loop stops. Otherwise its plain caption is restored.
-				If objDataGridColumn.SortExpression = strCurrentSortField Then
+				If objDataGridColumn.SortExpression = strCurrentSortField And strCurrentSortField <> "" Then
 					If strCurrentSortField = strNewSortExpr Then
 						If strSortDirection = ORDER_ASC Then
 							' In Webdings, "5" shows as an up triangle and "6" as a down triangle.
