@@ -187,6 +187,8 @@ Public Class OrderDetail
 		InitRequestObject()
 		mobjReq.Save(xDoc.InnerXml)
 		dgOrderDetail.EditItemIndex = -1
+		' With the only row of the last page deleted, the grid goes back a page.
+		If dgOrderDetail.Items.Count = 1 And dgOrderDetail.CurrentPageIndex > 0 Then dgOrderDetail.CurrentPageIndex -= 1
 		BindData()
 	End Sub
 	

@@ -193,6 +193,8 @@ Public Class OrderDetailSN
         InitRequestObject()
         mobjReq.Save(objDoc.InnerXml)
         dgOrderDetailSN.EditItemIndex = -1
+        ' With the only row of the last page deleted, the grid goes back a page.
+        If dgOrderDetailSN.Items.Count = 1 And dgOrderDetailSN.CurrentPageIndex > 0 Then dgOrderDetailSN.CurrentPageIndex -= 1
         BindData()
     End Sub
 

@@ -207,6 +207,8 @@ Public Class Supplier
         InitRequestObject()
         mobjReq.Save(xmlUpdateData.InnerXml)
         dgSupplier.EditItemIndex = -1
+        ' With the only row of the last page deleted, the grid goes back a page.
+        If dgSupplier.Items.Count = 1 And dgSupplier.CurrentPageIndex > 0 Then dgSupplier.CurrentPageIndex -= 1
         BindData()
     End Sub
 

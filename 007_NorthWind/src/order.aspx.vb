@@ -232,6 +232,8 @@ Public Class Order
         Me.mobjReq.Save(X.InnerXml)
 
         dgOrder.EditItemIndex = -1
+        ' With the only row of the last page deleted, the grid goes back a page.
+        If dgOrder.Items.Count = 1 And dgOrder.CurrentPageIndex > 0 Then dgOrder.CurrentPageIndex -= 1
         BindData()
 
     End Sub

@@ -194,6 +194,18 @@ Public Class SiteTests
         objPage.Click("Switchboard", "Show all")
         objPage.Click("Order ID", "Quantity")
         Assert.Matches("Discount Form 1 Blue Cheese 25.6 5 .* Cajun Seasoning 17.6 35 0.15 Edit Delete NorthWind", objPage.Text)
+
+        objPage = Open("Order.aspx")
+        objPage.Click("Page 1", "[ 2 ]")
+        objPage.Click("Seven Seas Imports", "Edit")
+        objPage.Click("Order ID", "Update", "ShipCityE", "Leeds")
+        Assert.Contains("Seven Seas Imports 90 Wadhurst Rd. Leeds", objPage.Text)
+        objPage = Open("OrderDetailSN.aspx")
+        objPage.Click("Page 1", "[ 2 ]")
+        objPage.Click("SN-4001", "Edit")
+        objPage.Click("Order ID", "Update", "SerialNumberE", "SN-4002")
+        Assert.Contains("Form 2 7 SN-7001 Edit Delete Form 3 4 SN-4002 Edit", objPage.Text)
+        Assert.Contains("Form 1 1 SN-1002 Edit", Open("OrderDetailSN.aspx").Text)
     End Sub
 
     <Fact>
@@ -220,6 +232,10 @@ Public Class SiteTests
         objPage.Click("Switchboard", "New")
         objPage.Post("", "", "btnSave", "Save", "CompanyNameX", "Nordic Fish")
         Assert.Equal("Nordic Fish", Open("SupplierForm.aspx?SupplierID=4").Field("CompanyNameX"))
+        objPage = Open("Supplier.aspx")
+        objPage.Click("Page 1", "[ 2 ]")
+        objPage.Click("Nordic Fish", "Delete")
+        Assert.Contains("Tokyo Foods", objPage.Text)
     End Sub
 
     <Fact>
@@ -227,7 +243,7 @@ Public Class SiteTests
         Dim objPage As SiteBrowser = Open("OrderDetailForm.aspx?OrderID=1&ProductID=1")
 
         objPage.Post("tabGrid", "1")
-        objPage.Click("Colours", "Edit")
+        objPage.Click("Colours", "Edit", "ProductIDX", "3")
         objPage.Click("Colours", "Update", "QtyE", "9")
         Assert.Contains("1 1 1 Red 9 Edit", objPage.Text)
         Const strArrow As String = "<span style=""font-family:webdings;font-size:X-Small;""> "
