@@ -278,13 +278,16 @@ Public Class CustomerForm
         'Secondary Key
         objFieldElement = objRoot.AppendChild(objXMLDoc.CreateElement("OLD___CustomerID"))
         ' The key the page was opened with is sent separately from the editable CustomerID box. On
-        ' insert it was never stored in ViewState.
+        ' the first save of an insert it was never stored in ViewState.
         objFieldElement.SetAttribute("val", ViewState("CustomerID"))
 
         InitRequestObject()
         ' BindData does not run on this postback, so the request object is initialised here before
         ' Save is called.
         mobjReq.Save(objXMLDoc.InnerXml)
+        ' A later save updates the row just saved, found by the key it was saved with.
+        ViewState("__Insert") = False
+        ViewState("CustomerID") = Customer___CustomerIDX.Text
     End Sub
 
 End Class

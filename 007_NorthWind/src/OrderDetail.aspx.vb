@@ -86,7 +86,7 @@ Public Class OrderDetailForm
                 dgOrderDetailSN.Visible = False
                 dgOrderDetailColor.Visible = False
                 ' Insert mode skips BindData, so the fields start empty and no keys are put in
-                ' ViewState. The OLD___ elements on save then carry no values.
+                ' ViewState. The OLD___ elements of the first save then carry no values.
                 tabGrid.Visible = False
 
             Else
@@ -252,6 +252,10 @@ Public Class OrderDetailForm
         InitRequestObject()
 
         mobjReq.Save(x.InnerXml)
+        ' A later save updates the row just saved, found by the keys it was saved with.
+        ViewState("__Insert") = False
+        ViewState("ProductID") = OrderDetail___ProductIDX.SelectedValue
+        ViewState("OrderID") = OrderDetail___OrderIDX.Text
 
     End Sub
 

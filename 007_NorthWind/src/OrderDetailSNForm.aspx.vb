@@ -174,7 +174,7 @@ Public Class OrderDetailSNForm
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("OrderID")), System.Xml.XmlElement)
         objValue.SetAttribute("val", OrderDetailSN___OrderIDX.Text)
 
-        ' In insert mode these keys were never stored in ViewState.
+        ' On the first save in insert mode these keys were never stored in ViewState.
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("OLD___SerialNumber")), System.Xml.XmlElement)
         objValue.SetAttribute("val", CType(ViewState("SerialNumber"), String))
         objValue = CType(objRoot.AppendChild(objDoc.CreateElement("OLD___ProductID")), System.Xml.XmlElement)
@@ -184,6 +184,11 @@ Public Class OrderDetailSNForm
 
         InitRequestObject()
         mobjReq.Save(objDoc.InnerXml)
+        ' A later save updates the row just saved, found by the keys it was saved with.
+        ViewState("__Insert") = False
+        ViewState("SerialNumber") = OrderDetailSN___SerialNumberX.Text
+        ViewState("ProductID") = OrderDetailSN___ProductIDX.Text
+        ViewState("OrderID") = OrderDetailSN___OrderIDX.Text
 
     End Sub
 End Class

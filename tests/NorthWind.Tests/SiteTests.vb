@@ -236,6 +236,13 @@ Public Class SiteTests
         objPage.Click("Page 1", "[ 2 ]")
         objPage.Click("Nordic Fish", "Delete")
         Assert.Contains("Tokyo Foods", objPage.Text)
+
+        ' A second save of a new row updates it.
+        objPage = Open("OrderDetail.aspx")
+        objPage.Click("Switchboard", "New")
+        objPage.Post("", "", "btnSave", "Save", "OrderIDX", "5", "ProductIDX", "4", "UnitPriceX", "17.6", "QuantityX", "6")
+        objPage.Post("", "", "btnSave", "Save", "QuantityX", "7")
+        Assert.Equal("7", Open("OrderDetailForm.aspx?OrderID=5&ProductID=4").Field("QuantityX"))
     End Sub
 
     <Fact>
