@@ -40,7 +40,7 @@ Public Class OrderDetailForm
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
         If (Not Page.IsPostBack) Then
-            If Request.Params.Count = 0 Then
+            If Request.QueryString.Count + Request.Form.Count = 0 Then
                 Server.Transfer("OrderDetail.aspx")
                 Return
             End If
@@ -157,6 +157,8 @@ Public Class OrderDetailForm
         mobjReq.Filters.Add(objFilter)
 
         MyBase.BindData()
+        ' With no row for the keys, the list is shown as for a request without them.
+        If mobjDS.Tables(0).Rows.Count = 0 Then Server.Transfer("OrderDetail.aspx")
 
         'Bind Master data
         If Not mobjDS.Tables(0).Rows(0).IsNull("Discount") Then

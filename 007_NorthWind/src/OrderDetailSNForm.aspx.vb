@@ -29,7 +29,7 @@ Public Class OrderDetailSNForm
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Page.IsPostBack = False Then
-            If Request.Params.Count = 0 Then
+            If Request.QueryString.Count + Request.Form.Count = 0 Then
                 ' Server.Transfer ends the current response, so the code after it does not run for
                 ' this request.
                 Server.Transfer("OrderDetailSN.aspx")
@@ -128,9 +128,10 @@ Public Class OrderDetailSNForm
             mobjReq.Filters.Add(objFilter)
         End With
 
-        ' The three key filters are expected to select exactly one row. If none matches, Rows(0)
-        ' throws.
+        ' The three key filters are expected to select exactly one row. If none matches, the list
+        ' is shown as for a request without keys.
         MyBase.BindData()
+        If mobjDS.Tables(0).Rows.Count = 0 Then Server.Transfer("OrderDetailSN.aspx")
         ' Null columns leave their text box as it is.
         If Not mobjDS.Tables(0).Rows(0).IsNull("SerialNumber") Then
             OrderDetailSN___SerialNumberX.Text = CType(mobjDS.Tables(0).DefaultView(0).Item("SerialNumber"), String)

@@ -54,7 +54,7 @@ Public Class OrderForm
         If Not Page.IsPostBack Then
             ' Without request parameters there is no order to show, so control goes to Order.aspx
             ' and nothing else on this page runs.
-            If Request.Params.Count = 0 Then
+            If Request.QueryString.Count + Request.Form.Count = 0 Then
                 Server.Transfer("Order.aspx")
                 Exit Sub
             End If
@@ -135,8 +135,9 @@ Public Class OrderForm
 
         MyBase.BindData()
 
-        ' The filter on OrderID must match a row; with no rows, Rows(0) throws. Null columns are
-        ' skipped, so their controls keep whatever they already show.
+        ' With no row for the OrderID, the list is shown as for a request without one. Null columns
+        ' are skipped, so their controls keep whatever they already show.
+        If mobjDS.Tables(0).Rows.Count = 0 Then Server.Transfer("Order.aspx")
         If Not mobjDS.Tables(0).Rows(0).IsNull("EmployeeID") Then
             Order___EmployeeIDX.SelectedValue = mobjDS.Tables(0).DefaultView(0)("EmployeeID")
         End If

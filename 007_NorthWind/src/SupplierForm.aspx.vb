@@ -45,7 +45,7 @@ Public Class SupplierForm
         ' binding again would overwrite the user's edits before btnSave_Click reads them.
         If Not Page.IsPostBack Then
             'Load Form Data
-            If Request.Params.Count = 0 Then
+            If Request.QueryString.Count + Request.Form.Count = 0 Then
                 ' Server.Transfer ends the current response, so nothing below it runs.
                 Server.Transfer("Supplier.aspx")
             Else
@@ -121,8 +121,9 @@ Public Class SupplierForm
         mobjReq.Filters.Add(pobjRange)
 
         MyBase.BindData()
-        ' A row must exist for this id, because Rows(0) throws when nothing matched. Null columns
+        ' With no row for this id, the list is shown as for a request without one. Null columns
         ' leave their box empty.
+        If mobjDS.Tables(0).Rows.Count = 0 Then Server.Transfer("Supplier.aspx")
         If Not mobjDS.Tables(0).Rows(0).IsNull("Address") Then Me.Supplier___AddressX.Text = CStr(mobjDS.Tables(0).DefaultView.Item(0).Item("Address"))
         If Not mobjDS.Tables(0).Rows(0).IsNull("City") Then Me.Supplier___CityX.Text = CStr(mobjDS.Tables(0).DefaultView.Item(0).Item("City"))
         If Not mobjDS.Tables(0).Rows(0).IsNull("CompanyName") Then Me.Supplier___CompanyNameX.Text = CStr(mobjDS.Tables(0).DefaultView.Item(0).Item("CompanyName"))

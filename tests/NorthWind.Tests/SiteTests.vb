@@ -243,6 +243,13 @@ Public Class SiteTests
         objPage.Post("", "", "btnSave", "Save", "OrderIDX", "5", "ProductIDX", "4", "UnitPriceX", "17.6", "QuantityX", "6")
         objPage.Post("", "", "btnSave", "Save", "QuantityX", "7")
         Assert.Equal("7", Open("OrderDetailForm.aspx?OrderID=5&ProductID=4").Field("QuantityX"))
+
+        ' With no key, or one of no row, the list is shown.
+        Assert.Contains("Suppliers List", Open("SupplierForm.aspx").Text)
+        Assert.Contains("Suppliers List", Open("SupplierForm.aspx?SupplierID=99").Text)
+        Assert.Contains("Orders List", Open("OrderForm.aspx").Text)
+        Assert.Contains("Serial Numbers List", Open("OrderDetailSNForm.aspx").Text)
+        Assert.Contains("Order Details List", Open("OrderDetailForm.aspx?OrderID=1&ProductID=99").Text)
     End Sub
 
     <Fact>
