@@ -416,7 +416,7 @@ Public Class FormsTests
             Chattr("-i")
         End Try
         Tool("Save")
-        Assert.Equal(New Bitmap(strFile).Size, New Bitmap(New MemoryStream(CType(Picture(), Byte()))).Size)
+        Assert.Equal(File.ReadAllBytes(strFile), CType(Picture(), Byte()))
         Tool("Browse")
         Tool("Refresh")
         Assert.Equal(New Size(5, 4), pic.Controls.Find("PictureBox1", True)(0).Size)

@@ -173,7 +173,7 @@ Public Class CXPicture
 
                 fs = New FileStream(.FileName, FileMode.Open, FileAccess.Read)
 
-                ReDim bytImage(CInt(fs.Length))
+                ReDim bytImage(CInt(fs.Length) - 1)
                 fs.Read(bytImage, 0, fs.Length)
                 fs.Close()
 
