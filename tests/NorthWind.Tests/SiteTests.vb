@@ -24,20 +24,14 @@ Public Class SiteFixture
         Directory.CreateDirectory(Path.Combine(mstrRoot, "Data"))
         ' The database is made from the script as the build makes Data/nwind.mdb, which a site served
         ' from the repository writes to.
-        Dim objStart As New ProcessStartInfo("sqlite3", "-bail """ & Path.Combine(mstrRoot, "Data", "nwind.mdb") & """")
-        objStart.UseShellExecute = False
-        objStart.RedirectStandardInput = True
-        Dim objSqlite As Process = Process.Start(objStart)
-        objSqlite.StandardInput.Write(File.ReadAllText(Path.Combine(strRepo, "Data", "nwind.sql")))
-        objSqlite.StandardInput.Close()
-        objSqlite.WaitForExit()
+        Execute(File.ReadAllText(Path.Combine(strRepo, "Data", "nwind.sql")))
 
         Dim objListener As New TcpListener(IPAddress.Loopback, 0)
         objListener.Start()
         Dim lngPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
         objListener.Stop()
         BaseUrl = "http://127.0.0.1:" & lngPort & "/"
-        objStart = New ProcessStartInfo("bash", String.Format("""{0}"" {1} ""{2}""", Path.Combine(strRepo, "007_NorthWind", "run-site.sh"), lngPort, Path.Combine(mstrRoot, "site")))
+        Dim objStart As New ProcessStartInfo("bash", String.Format("""{0}"" {1} ""{2}""", Path.Combine(strRepo, "007_NorthWind", "run-site.sh"), lngPort, Path.Combine(mstrRoot, "site")))
         objStart.UseShellExecute = False
         objStart.EnvironmentVariables("NOBUILD") = "1"
         mobjHost = Process.Start(objStart)
@@ -52,10 +46,17 @@ Public Class SiteFixture
     End Sub
 
     ''' <summary>
-    ''' Runs a statement on the site's database, as the Windows program may write to it.
+    ''' Runs SQL on the site's database: the script that makes it, or a statement as the Windows program
+    ''' may write.
     ''' </summary>
     Public Sub Execute(ByVal strSql As String)
-        Process.Start("sqlite3", """" & Path.Combine(mstrRoot, "Data", "nwind.mdb") & """ """ & strSql & """").WaitForExit()
+        Dim objStart As New ProcessStartInfo("sqlite3", "-bail """ & Path.Combine(mstrRoot, "Data", "nwind.mdb") & """")
+        objStart.UseShellExecute = False
+        objStart.RedirectStandardInput = True
+        Dim objSqlite As Process = Process.Start(objStart)
+        objSqlite.StandardInput.Write(strSql)
+        objSqlite.StandardInput.Close()
+        objSqlite.WaitForExit()
     End Sub
 
     Private Shared Sub Copy(ByVal strFrom As String, ByVal strTo As String)
