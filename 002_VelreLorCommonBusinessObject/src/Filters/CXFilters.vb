@@ -82,7 +82,7 @@ Public Class CXFilters
                 objFilter = CType(InnerList.Item(i), CXFilterBase)
                 ' An item that fails the cast to CXFilterBase is handled in Catch as a nested
                 ' CXFilters.
-                strTemp = CType(objFilter, CXFilterBase).WhereClause(strSrcTable, cmd, Index)
+                strTemp = objFilter.WhereClause(strSrcTable, cmd, Index)
                 If strTemp <> "" Then
                     If strClause <> "" Then
                         strClause &= " AND "
@@ -92,7 +92,7 @@ Public Class CXFilters
             Catch When TypeOf InnerList.Item(i) Is CXFilters
                 Dim objFilter As CXFilters
                 objFilter = CType(InnerList.Item(i), CXFilters)
-                strTemp = CType(objFilter, CXFilters).WhereClause(strSrcTable, cmd)
+                strTemp = objFilter.WhereClause(strSrcTable, cmd)
                 If strTemp <> "" Then
                     ' Removes the 7-character " WHERE " prefix that the nested call adds.
                     strTemp = strTemp.Substring(7)
