@@ -8,7 +8,7 @@ Namespace Filters
 Public MustInherit Class CXFilterBase
     Implements ICloneable
     Private mstrColumnName As String
-    Private mobjDataType As String
+    Private mstrDataType As String
 
     Public Property ColumnName() As String
         Get
@@ -21,10 +21,10 @@ Public MustInherit Class CXFilterBase
 
     Public Property DataType() As String
         Get
-            Return mobjDataType
+            Return mstrDataType
         End Get
         Set(ByVal Value As String)
-            mobjDataType = Value
+            mstrDataType = Value
         End Set
     End Property
 
