@@ -5,9 +5,9 @@ Public Class CXFormatStyle
     Private mobjFont As Drawing.Font
     Private mobjForeColor As Drawing.Color
     Private mobjBackColor As Drawing.Color
-    Private mlngIcon As String
-    Private mlngBMPIcon As String
-    Private mlngBackgroundPicture As String
+    Private mstrIcon As String
+    Private mstrBMPIcon As String
+    Private mstrBackgroundPicture As String
     Private mlngAlignment As VelreLor.Common.UserInterface.FieldControlAlignEnum
 
     Public Property Name() As String
@@ -49,28 +49,28 @@ Public Class CXFormatStyle
 
     Public Property Icon() As String
         Get
-            Return mlngIcon
+            Return mstrIcon
         End Get
         Set(ByVal Value As String)
-            mlngIcon = Value
+            mstrIcon = Value
         End Set
     End Property
     'Cross Platform icon support in BMP format
     Public Property BMPIcon() As String
         Get
-            Return mlngBMPIcon
+            Return mstrBMPIcon
         End Get
         Set(ByVal Value As String)
-            mlngBMPIcon = Value
+            mstrBMPIcon = Value
         End Set
     End Property
 
     Public Property BackgroundPicture() As String
         Get
-            Return mlngBackgroundPicture
+            Return mstrBackgroundPicture
         End Get
         Set(ByVal Value As String)
-            mlngBackgroundPicture = Value
+            mstrBackgroundPicture = Value
         End Set
     End Property
 
