@@ -94,7 +94,7 @@ Public Class DataGridImageColumn
     ''' <summary>
     ''' The icon names read in the constructor must exist in this resource set.
     ''' </summary>
-    Private mBMPResMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("VelreLor.Windows.Controls.DataGrid.ToobarIcons", GetType(DataGridImageColumn).Module.Assembly)
+    Private mBMPResMgr As System.Resources.ResourceManager = New System.Resources.ResourceManager("VelreLor.Windows.Controls.DataGrid.ToolbarIcons", GetType(DataGridImageColumn).Module.Assembly)
 
 #End Region 'Fields
 
