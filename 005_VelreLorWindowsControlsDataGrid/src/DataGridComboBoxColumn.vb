@@ -91,7 +91,7 @@ Public Class DataGridComboBoxColumn
         Return String.Empty
     End Function
 
-    Private Sub HidemobjComboBox()
+    Private Sub HideComboBox()
         ' Focus goes back to the grid first so it does not stay on a hidden control.
         If (mobjCombo.Focused) Then
             Me.DataGridTableStyle.DataGrid.Focus()
@@ -149,13 +149,13 @@ Public Class DataGridComboBoxColumn
     ' DataGridColumnStyle methods
     Protected Overrides Sub Abort(ByVal RowNum As Integer)
         RollBack()
-        HidemobjComboBox()
+        HideComboBox()
         EndEdit()
     End Sub
 
     Protected Overrides Function Commit(ByVal DataSource As CurrencyManager, ByVal RowNum As Integer) As [Boolean]
         ' The combo is hidden even when no edit is active.
-        HidemobjComboBox()
+        HideComboBox()
         If Not InEdit Then
             Return True
         End If
