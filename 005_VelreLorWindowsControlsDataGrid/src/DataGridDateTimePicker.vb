@@ -29,7 +29,7 @@ Public Class DataGridDateTimePicker
             If Not Checked Then
                 Return System.Convert.DBNull
             Else
-                Return CType(Value, DateTime)
+                Return Value
             End If
         End Get
         Set(ByVal Value As Object)

@@ -52,7 +52,7 @@ Public Class CXSearchField
             cbo.BindingContext = New System.Windows.Forms.BindingContext
             cbo.SelectedIndex = -1
             For intIndex As Integer = 0 To mobjLookup.Rows.Count - 1
-                If CStr(mobjLookup.Rows(intIndex)(0) & "") = objValue & "" Then cbo.SelectedIndex = intIndex
+                If mobjLookup.Rows(intIndex)(0) & "" = objValue & "" Then cbo.SelectedIndex = intIndex
             Next
             ctl = cbo
         End If

@@ -112,7 +112,7 @@ Partial Public Class frmSearch
 
             Else
                 Dim dt As DataTable = BuildDataTable("Filters0")
-                InitializeSingleFilter(CType(objFilters, VelreLor.Common.BusinessObject.Filters.CXFilters), dt, pnlMain)
+                InitializeSingleFilter(objFilters, dt, pnlMain)
             End If
         End If
     End Sub
