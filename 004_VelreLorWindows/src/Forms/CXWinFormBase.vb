@@ -232,7 +232,7 @@ Public Class CXWinFormBase
     End Sub
 
     Private Sub CXWinFormBase_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim strMsg As MsgBoxStyle
+        Dim intStyle As MsgBoxStyle
         Dim intResponse As MsgBoxResult
         ' Mono cancels the close when a box cannot be written back, such as an empty number; the
         ' question below decides.
@@ -240,8 +240,8 @@ Public Class CXWinFormBase
         ' Yes saves and closes, No closes without saving, and Cancel keeps the form open. A save
         ' that fails leaves the form dirty, and open with its edits.
         If IsDirty Then
-            strMsg = MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question
-            intResponse = MsgBox(mobjApp.LoadResString("ID_msg_RecordChanged"), strMsg, mobjApp.ApplicationName)
+            intStyle = MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question
+            intResponse = MsgBox(mobjApp.LoadResString("ID_msg_RecordChanged"), intStyle, mobjApp.ApplicationName)
             If intResponse = MsgBoxResult.Yes Then
                 AcceptChanges()
                 e.Cancel = IsDirty
