@@ -19,8 +19,6 @@ Public Class CXListForm
     ''' editable.
     ''' </summary>
     Public Sub Initialize(ByVal objApp As IMainApp, ByVal strObjectName As String)
-        Dim args() As Object = New Object(0) {}
-
         mobjApp = objApp
         mstrObjectName = strObjectName
 

@@ -401,11 +401,9 @@ Partial Public Class frmSearch
 
     Private ReadOnly Property GetPath() As String
         Get
-            Dim strPath As String
             ' Filters are stored per user, per application and per object name. Each saved filter
             ' is one value named after the filter.
-            strPath = "Software\VelreLorGenerated\" + mobjApp.ApplicationName + "\Filters\" + mstrObjectName
-            Return strPath
+            Return "Software\VelreLorGenerated\" + mobjApp.ApplicationName + "\Filters\" + mstrObjectName
         End Get
     End Property
     Private Sub Save()
