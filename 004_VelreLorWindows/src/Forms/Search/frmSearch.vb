@@ -159,7 +159,7 @@ Partial Public Class frmSearch
             objField = colum.Value
             row = dt.NewRow
             row(0) = objField.dbName
-            row(1) = 2
+            row(1) = ConditionOperator.Equal
             row(4) = mobjApp.LoadResString(objField.FieldCaption)
             row(5) = objField.DataType
             dt.Rows.Add(row)
