@@ -104,17 +104,17 @@ Public Class DataGridComboBoxColumn
     End Sub
 
     Private Sub PaintText(ByVal g As Graphics, ByVal Bounds As Rectangle, ByVal Text As String, ByVal AlignToRight As Boolean, ByVal RowNum As Integer)
-        Dim CurForeBrush As Brush = Nothing
+        Dim CurBackBrush As Brush = Nothing
         ' Odd rows use AlternatingBackColor and even rows, including row 0, use BackColor.
         If ((RowNum Mod 2) <> 0) Then
-            CurForeBrush = New SolidBrush(Me.DataGridTableStyle.AlternatingBackColor)
+            CurBackBrush = New SolidBrush(Me.DataGridTableStyle.AlternatingBackColor)
         Else
-            CurForeBrush = New SolidBrush(Me.DataGridTableStyle.BackColor)
+            CurBackBrush = New SolidBrush(Me.DataGridTableStyle.BackColor)
         End If
         Dim ForeBrush As Brush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
 
-        PaintText(g, Bounds, Text, CurForeBrush, ForeBrush, AlignToRight)
-        CurForeBrush.Dispose()
+        PaintText(g, Bounds, Text, CurBackBrush, ForeBrush, AlignToRight)
+        CurBackBrush.Dispose()
         ForeBrush.Dispose()
     End Sub
 
