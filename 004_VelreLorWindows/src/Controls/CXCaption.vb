@@ -202,18 +202,18 @@ Inherits System.Windows.Forms.UserControl
 #Region "Support Methods"
 
     ''' <summary>
-    ''' Here y holds Left and x holds Top. Top and left strips use clrTopLeft; the right and bottom
+    ''' Top and left strips use clrTopLeft; the right and bottom
     ''' strips are drawn last, so they own the corners.
     ''' </summary>
     Private Sub Draw3dRect(ByVal e As Graphics, ByVal rc As Rectangle, ByVal clrTopLeft As Color, ByVal clrBottomRight As Color)
-        Dim y As Single = rc.Left
-        Dim x As Single = rc.Top
+        Dim x As Single = rc.Left
+        Dim y As Single = rc.Top
         Dim iwidth As Single = rc.Right - rc.Left
         Dim iheight As Single = rc.Bottom - rc.Top
-        FillSolidRect(e, y, x, iwidth - 1, 1, clrTopLeft)
-        FillSolidRect(e, y, x, 1, iheight - 1, clrTopLeft)
-        FillSolidRect(e, y + iwidth - 1, x, 1, iheight, clrBottomRight)
-        FillSolidRect(e, y, x + iheight - 1, iwidth, 1, clrBottomRight)
+        FillSolidRect(e, x, y, iwidth - 1, 1, clrTopLeft)
+        FillSolidRect(e, x, y, 1, iheight - 1, clrTopLeft)
+        FillSolidRect(e, x + iwidth - 1, y, 1, iheight, clrBottomRight)
+        FillSolidRect(e, x, y + iheight - 1, iwidth, 1, clrBottomRight)
     End Sub
 
     ''' <summary>

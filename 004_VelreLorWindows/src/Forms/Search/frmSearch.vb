@@ -125,11 +125,11 @@ Partial Public Class frmSearch
     Private Function AddButton(Optional ByVal pnl As Panel = Nothing) As ToolBarButton
         Dim strCaption As String
         If Not pnl Is Nothing Then strCaption = "Or..." Else strCaption = "More Or..."
-        Dim objToolbar As New ToolBarButton(strCaption)
-        tbPages.Buttons.Add(objToolbar)
-        objToolbar.ImageIndex = 2
-        If Not pnl Is Nothing Then objToolbar.Tag = pnl
-        Return objToolbar
+        Dim objButton As New ToolBarButton(strCaption)
+        tbPages.Buttons.Add(objButton)
+        objButton.ImageIndex = 2
+        If Not pnl Is Nothing Then objButton.Tag = pnl
+        Return objButton
     End Function
     ''' <summary>
     ''' A new page panel overlays pnlMain at the same place and size, and stays hidden until its
@@ -150,13 +150,13 @@ Partial Public Class frmSearch
     Private Sub InitializeNewSingleFilter(ByRef dt As DataTable, ByVal pnl As Panel)
         Dim row As DataRow
         Dim objLay As VelreLor.Common.UserInterface.CXObjectLay
-        Dim colum As DictionaryEntry
+        Dim column As DictionaryEntry
         Dim coreLayoutClass As CXLayoutFile = mobjApp.GetLayout()
         'Check on the object type
         objLay = CType(coreLayoutClass.CXObjectLays(mstrObjectName), VelreLor.Common.UserInterface.CXObjectLay)
         Dim objField As CXField
-        For Each colum In objLay.Columns
-            objField = colum.Value
+        For Each column In objLay.Columns
+            objField = column.Value
             row = dt.NewRow
             row(0) = objField.dbName
             row(1) = ConditionOperator.Equal
@@ -361,13 +361,13 @@ Partial Public Class frmSearch
     End Sub
 
     Private Sub tbPages_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbPages.ButtonClick
-        Dim objToolBarNew As ToolBarButton
-        objToolBarNew = e.Button
+        Dim objClickedButton As ToolBarButton
+        objClickedButton = e.Button
         Dim objPanel As Panel
         ' The loop walks a copy, since a click on "More Or..." adds a button to tbPages.
         For Each toolButton As ToolBarButton In New ArrayList(tbPages.Buttons)
 
-            If toolButton Is objToolBarNew Then
+            If toolButton Is objClickedButton Then
                 ' On the untagged "More Or..." button the Visible assignment throws, and the Catch
                 ' turns that click into a new page.
                 Try
