@@ -127,8 +127,7 @@ Namespace NorthWindQueryObjects
                     ' The rethrown exception keeps the message and carries the original as
                     ' InnerException, so callers catch a plain Exception type. The other lists
                     ' wrap errors the same way.
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetCategoriesList
@@ -157,8 +156,7 @@ Namespace NorthWindQueryObjects
                 Catch excp As Exception
                     mobjDSGetProductList = Nothing
                     objConnection.Close()
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetProductList
@@ -191,8 +189,7 @@ Namespace NorthWindQueryObjects
                 Catch excp As Exception
                     mobjDSGetEmployeeList = Nothing
                     objConnection.Close()
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetEmployeeList
@@ -221,8 +218,7 @@ Namespace NorthWindQueryObjects
                 Catch excp As Exception
                     mobjDSGetCustomerList = Nothing
                     objConnection.Close()
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetCustomerList
@@ -252,8 +248,7 @@ Namespace NorthWindQueryObjects
                 Catch excp As Exception
                     mobjDSGetSupplierList = Nothing
                     objConnection.Close()
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetSupplierList
@@ -284,8 +279,7 @@ Namespace NorthWindQueryObjects
                 Catch excp As Exception
                     mobjDSGetShipperList = Nothing
                     objConnection.Close()
-                    Dim excpWhere As Exception = New Exception(excp.Message, CType(excp, Exception))
-                    Throw excpWhere
+                    Throw New Exception(excp.Message, excp)
                 End Try
             End If
             Return mobjDSGetShipperList
