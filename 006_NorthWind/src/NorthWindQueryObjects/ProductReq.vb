@@ -176,15 +176,15 @@ Namespace NorthWindQueryObjects
                         da.Fill(dataSource, "OrderDetailSN")
                         ' Serial numbers belong to an order line through the two-column key
                         ' OrderID plus ProductID. Both columns must be present in both tables.
-                        Dim dcPK_orde_orderd(1) As DataColumn
-                        Dim dcFK_orderd(1) As DataColumn
-                        Dim drRel_orde_orderd As DataRelation
-                        dcPK_orde_orderd(0) = dataSource.Tables("OrderDetail").Columns("OrderID")
-                        dcFK_orderd(0) = dataSource.Tables("OrderDetailSN").Columns("OrderID")
-                        dcPK_orde_orderd(1) = dataSource.Tables("OrderDetail").Columns("ProductID")
-                        dcFK_orderd(1) = dataSource.Tables("OrderDetailSN").Columns("ProductID")
-                        drRel_orde_orderd = New DataRelation("OrderDetailOrderDetailSN", dcPK_orde_orderd, dcFK_orderd, False)
-                        dataSource.Relations.Add(drRel_orde_orderd)
+                        Dim dcPK_SN(1) As DataColumn
+                        Dim dcFK_SN(1) As DataColumn
+                        Dim drRel_SN As DataRelation
+                        dcPK_SN(0) = dataSource.Tables("OrderDetail").Columns("OrderID")
+                        dcFK_SN(0) = dataSource.Tables("OrderDetailSN").Columns("OrderID")
+                        dcPK_SN(1) = dataSource.Tables("OrderDetail").Columns("ProductID")
+                        dcFK_SN(1) = dataSource.Tables("OrderDetailSN").Columns("ProductID")
+                        drRel_SN = New DataRelation("OrderDetailOrderDetailSN", dcPK_SN, dcFK_SN, False)
+                        dataSource.Relations.Add(drRel_SN)
                         Dim objreqOrderDetailColor As New OrderDetailColorReq("")
                         cmd.Parameters.Clear()
                         strSQL = objreqOrderDetailColor.GetFieldSQL
@@ -192,15 +192,15 @@ Namespace NorthWindQueryObjects
                         strSQL = strSQL & Me.WhereClause("Products", cmd)
                         cmd.CommandText = strSQL
                         da.Fill(dataSource, "OrderDetailColor")
-                        Dim dcPK_orde_orderd_1(1) As DataColumn
-                        Dim dcFK_orderd_1(1) As DataColumn
-                        Dim drRel_orde_orderd_1 As DataRelation
-                        dcPK_orde_orderd_1(0) = dataSource.Tables("OrderDetail").Columns("OrderID")
-                        dcFK_orderd_1(0) = dataSource.Tables("OrderDetailColor").Columns("OrderID")
-                        dcPK_orde_orderd_1(1) = dataSource.Tables("OrderDetail").Columns("ProductID")
-                        dcFK_orderd_1(1) = dataSource.Tables("OrderDetailColor").Columns("ProductID")
-                        drRel_orde_orderd_1 = New DataRelation("OrderDetailOrderDetailColor", dcPK_orde_orderd_1, dcFK_orderd_1, False)
-                        dataSource.Relations.Add(drRel_orde_orderd_1)
+                        Dim dcPK_Color(1) As DataColumn
+                        Dim dcFK_Color(1) As DataColumn
+                        Dim drRel_Color As DataRelation
+                        dcPK_Color(0) = dataSource.Tables("OrderDetail").Columns("OrderID")
+                        dcFK_Color(0) = dataSource.Tables("OrderDetailColor").Columns("OrderID")
+                        dcPK_Color(1) = dataSource.Tables("OrderDetail").Columns("ProductID")
+                        dcFK_Color(1) = dataSource.Tables("OrderDetailColor").Columns("ProductID")
+                        drRel_Color = New DataRelation("OrderDetailOrderDetailColor", dcPK_Color, dcFK_Color, False)
+                        dataSource.Relations.Add(drRel_Color)
                     End If
                 End If
                 cn.Close()
