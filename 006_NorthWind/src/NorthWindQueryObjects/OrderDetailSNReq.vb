@@ -239,9 +239,9 @@ Public Class OrderDetailSNReq
             trans = cn.BeginTransaction(IsolationLevel.ReadCommitted)
 
             Try
-                Dim objTable As DataRowCollection = obj.Tables("OrderDetailSN").Rows
+                Dim objRows As DataRowCollection = obj.Tables("OrderDetailSN").Rows
                 Dim objRow As DataRow
-                For Each objRow In objTable
+                For Each objRow In objRows
                     ' Rows in any other state, such as Unchanged or Detached, are left out of the
                     ' save.
                     Select Case objRow.RowState
