@@ -17,10 +17,10 @@ Namespace NorthWindQueryObjects
 ''' emCategoryFields value. The Picture column maps to the property Picture_ rather than to a
 ''' property named Picture.
 ''' </summary>
-<CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="CategoryID", DataType:=3, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=2), _
-CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="CategoryName", DataType:=202, Size:=15, FieldNumber:=8), _
+<CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="CategoryID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=2), _
+CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="CategoryName", DataType:=emDataType.dbText, Size:=15, FieldNumber:=8), _
 CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="Description", Size:=536870910, FieldNumber:=4), _
-CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="Picture", DataType:=205, Size:=1073741823, PropertyName:="Picture_", FieldNumber:=16)> _
+CXDBInfoAttribute(DBTableName:="Categories", DBFieldName:="Picture", DataType:=System.Data.OleDb.OleDbType.LongVarBinary, Size:=1073741823, PropertyName:="Picture_", FieldNumber:=16)> _
 Public Class CategoryReq
     Implements IRequestObject, ICloneable
 

@@ -15,21 +15,21 @@ Namespace NorthWindQueryObjects
 ''' for example, CellPhone2 is 32768 in both. Both are used together to pick the shown columns, so
 ''' keep them equal.
 ''' </summary>
-<CXDBInfo(PropertyName:="CellPhone2", DBTableName:="Customers", DBFieldName:="Cell Phone 2", DataType:=202, Size:=24, FieldNumber:=32768)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="CustomerID", DataType:=202, Size:=5, IsPrimaryKey:=True, FieldNumber:=128)> _
-<CXDBInfo(PropertyName:="CellPhone", DBTableName:="Customers", DBFieldName:="Cell Phone", DataType:=202, Size:=24, FieldNumber:=16384)> _
-<CXDBInfo(PropertyName:="Fax2", DBTableName:="Customers", DBFieldName:="Fax 2", DataType:=202, Size:=24, FieldNumber:=8192)> _
-<CXDBInfo(PropertyName:="Phone2", DBTableName:="Customers", DBFieldName:="Phone 2", DataType:=202, Size:=24, FieldNumber:=4096)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="Region", DataType:=202, Size:=15, FieldNumber:=2048)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="PostalCode", DataType:=202, Size:=10, FieldNumber:=1024)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="Phone", DataType:=202, Size:=24, FieldNumber:=512)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="Fax", DataType:=202, Size:=24, FieldNumber:=256)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="CompanyName", DataType:=202, Size:=40, FieldNumber:=8)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="Country", DataType:=202, Size:=15, FieldNumber:=64)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="ContactTitle", DataType:=202, Size:=30, FieldNumber:=32)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="ContactName", DataType:=202, Size:=30, FieldNumber:=16)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="Address", DataType:=202, Size:=60, FieldNumber:=2)> _
-<CXDBInfo(DBTableName:="Customers", DBFieldName:="City", DataType:=202, Size:=15, FieldNumber:=4)> _
+<CXDBInfo(PropertyName:="CellPhone2", DBTableName:="Customers", DBFieldName:="Cell Phone 2", DataType:=emDataType.dbText, Size:=24, FieldNumber:=32768)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="CustomerID", DataType:=emDataType.dbText, Size:=5, IsPrimaryKey:=True, FieldNumber:=128)> _
+<CXDBInfo(PropertyName:="CellPhone", DBTableName:="Customers", DBFieldName:="Cell Phone", DataType:=emDataType.dbText, Size:=24, FieldNumber:=16384)> _
+<CXDBInfo(PropertyName:="Fax2", DBTableName:="Customers", DBFieldName:="Fax 2", DataType:=emDataType.dbText, Size:=24, FieldNumber:=8192)> _
+<CXDBInfo(PropertyName:="Phone2", DBTableName:="Customers", DBFieldName:="Phone 2", DataType:=emDataType.dbText, Size:=24, FieldNumber:=4096)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="Region", DataType:=emDataType.dbText, Size:=15, FieldNumber:=2048)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="PostalCode", DataType:=emDataType.dbText, Size:=10, FieldNumber:=1024)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="Phone", DataType:=emDataType.dbText, Size:=24, FieldNumber:=512)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="Fax", DataType:=emDataType.dbText, Size:=24, FieldNumber:=256)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="CompanyName", DataType:=emDataType.dbText, Size:=40, FieldNumber:=8)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="Country", DataType:=emDataType.dbText, Size:=15, FieldNumber:=64)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="ContactTitle", DataType:=emDataType.dbText, Size:=30, FieldNumber:=32)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="ContactName", DataType:=emDataType.dbText, Size:=30, FieldNumber:=16)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="Address", DataType:=emDataType.dbText, Size:=60, FieldNumber:=2)> _
+<CXDBInfo(DBTableName:="Customers", DBFieldName:="City", DataType:=emDataType.dbText, Size:=15, FieldNumber:=4)> _
 Public Class CustomerReq
     Implements IRequestObject, ICloneable
 

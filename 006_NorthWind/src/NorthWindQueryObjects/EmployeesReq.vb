@@ -17,23 +17,23 @@ Namespace NorthWindQueryObjects
     ''' applied against these attributes when building the column list and the row map. EmployeeID
     ''' is marked primary key, auto-incremented and not updatable.
     ''' </summary>
-    <CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="EmployeeID", DataType:=3, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=2), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="FirstName", DataType:=202, Size:=10, FieldNumber:=8), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="LastName", DataType:=202, Size:=20, FieldNumber:=4), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Title", DataType:=202, Size:=30, FieldNumber:=16), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="TitleOfCourtesy", DataType:=202, Size:=25, FieldNumber:=32), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="BirthDate", DataType:=7, Size:=8, FieldNumber:=64), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="HireDate", DataType:=7, Size:=8, FieldNumber:=128), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Address", DataType:=202, Size:=60, FieldNumber:=256), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="City", DataType:=202, Size:=15, FieldNumber:=512), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Region", DataType:=202, Size:=15, FieldNumber:=1024), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="PostalCode", DataType:=202, Size:=10, FieldNumber:=2048), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Country", DataType:=202, Size:=15, FieldNumber:=4096), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="HomePhone", DataType:=202, Size:=24, FieldNumber:=8192), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Extension", DataType:=202, Size:=4, FieldNumber:=16384), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Photo", DataType:=205, Size:=1073741823, FieldNumber:=32768), _
+    <CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="EmployeeID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=2), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="FirstName", DataType:=emDataType.dbText, Size:=10, FieldNumber:=8), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="LastName", DataType:=emDataType.dbText, Size:=20, FieldNumber:=4), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Title", DataType:=emDataType.dbText, Size:=30, FieldNumber:=16), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="TitleOfCourtesy", DataType:=emDataType.dbText, Size:=25, FieldNumber:=32), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="BirthDate", DataType:=System.Data.OleDb.OleDbType.Date, Size:=8, FieldNumber:=64), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="HireDate", DataType:=System.Data.OleDb.OleDbType.Date, Size:=8, FieldNumber:=128), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Address", DataType:=emDataType.dbText, Size:=60, FieldNumber:=256), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="City", DataType:=emDataType.dbText, Size:=15, FieldNumber:=512), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Region", DataType:=emDataType.dbText, Size:=15, FieldNumber:=1024), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="PostalCode", DataType:=emDataType.dbText, Size:=10, FieldNumber:=2048), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Country", DataType:=emDataType.dbText, Size:=15, FieldNumber:=4096), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="HomePhone", DataType:=emDataType.dbText, Size:=24, FieldNumber:=8192), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Extension", DataType:=emDataType.dbText, Size:=4, FieldNumber:=16384), _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Photo", DataType:=System.Data.OleDb.OleDbType.LongVarBinary, Size:=1073741823, FieldNumber:=32768), _
     CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="Notes", Size:=536870910, FieldNumber:=65536), _
-    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="ReportsTo", DataType:=3, Size:=4, FieldNumber:=131072)> _
+    CXDBInfoAttribute(DBTableName:="Employees", DBFieldName:="ReportsTo", DataType:=emDataType.dbLong, Size:=4, FieldNumber:=131072)> _
     Public Class EmployeesReq
         Implements IRequestObject
         Implements ICloneable

@@ -12,9 +12,9 @@ Namespace NorthWindQueryObjects
 ''' of emOrderDetailSNFields, so a new column needs both an attribute and an enum member with the
 ''' same number.
 ''' </summary>
-<CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="SerialNumber", DataType:=202, Size:=50, IsPrimaryKey:=True, FieldNumber:=2), _
-CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="ProductID", DataType:=3, Size:=4, IsPrimaryKey:=True, FieldNumber:=4), _
-CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="OrderID", DataType:=3, Size:=4, IsPrimaryKey:=True, FieldNumber:=8)> _
+<CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="SerialNumber", DataType:=emDataType.dbText, Size:=50, IsPrimaryKey:=True, FieldNumber:=2), _
+CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="ProductID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, FieldNumber:=4), _
+CXDBInfo(DBTableName:="Order Detail SerialNumbers", DBFieldName:="OrderID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, FieldNumber:=8)> _
 Public Class OrderDetailSNReq
     Implements BaseClass.IRequestObject
     Implements System.ICloneable

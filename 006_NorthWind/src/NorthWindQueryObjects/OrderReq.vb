@@ -15,20 +15,20 @@ Namespace NorthWindQueryObjects
 ''' Each attribute maps one Orders column to a property of Order. FieldNumber equals the matching
 ''' emOrderFields value.
 ''' </summary>
-<CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="OrderID", DataType:=3, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=256), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="CustomerID", DataType:=202, Size:=5, FieldNumber:=512), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="EmployeeID", DataType:=3, Size:=4, FieldNumber:=2), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="OrderDate", DataType:=7, Size:=8, FieldNumber:=4), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="RequiredDate", DataType:=7, Size:=8, FieldNumber:=8), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShippedDate", DataType:=7, Size:=8, FieldNumber:=1024), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipVia", DataType:=3, Size:=4, FieldNumber:=64), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="Freight", DataType:=6, Size:=8, FieldNumber:=2048), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipName", DataType:=202, Size:=40, FieldNumber:=32), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipAddress", DataType:=202, Size:=60, FieldNumber:=16384), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipCity", DataType:=202, Size:=15, FieldNumber:=16), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipRegion", DataType:=202, Size:=15, FieldNumber:=128), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipPostalCode", DataType:=202, Size:=10, FieldNumber:=4096), _
-CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipCountry", DataType:=202, Size:=15, FieldNumber:=8192)> _
+<CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="OrderID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=256), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="CustomerID", DataType:=emDataType.dbText, Size:=5, FieldNumber:=512), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="EmployeeID", DataType:=emDataType.dbLong, Size:=4, FieldNumber:=2), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="OrderDate", DataType:=System.Data.OleDb.OleDbType.Date, Size:=8, FieldNumber:=4), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="RequiredDate", DataType:=System.Data.OleDb.OleDbType.Date, Size:=8, FieldNumber:=8), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShippedDate", DataType:=System.Data.OleDb.OleDbType.Date, Size:=8, FieldNumber:=1024), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipVia", DataType:=emDataType.dbLong, Size:=4, FieldNumber:=64), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="Freight", DataType:=System.Data.OleDb.OleDbType.Currency, Size:=8, FieldNumber:=2048), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipName", DataType:=emDataType.dbText, Size:=40, FieldNumber:=32), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipAddress", DataType:=emDataType.dbText, Size:=60, FieldNumber:=16384), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipCity", DataType:=emDataType.dbText, Size:=15, FieldNumber:=16), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipRegion", DataType:=emDataType.dbText, Size:=15, FieldNumber:=128), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipPostalCode", DataType:=emDataType.dbText, Size:=10, FieldNumber:=4096), _
+CXDBInfoAttribute(DBTableName:="Orders", DBFieldName:="ShipCountry", DataType:=emDataType.dbText, Size:=15, FieldNumber:=8192)> _
 Public Class OrderReq
     Implements IRequestObject, ICloneable
 

@@ -12,16 +12,16 @@ Namespace NorthWindQueryObjects
     ''' Each attribute maps one property to a Products column. The FieldNumber values equal the
     ''' emProductFields bits, so ShowedFields selects columns by bit.
     ''' </summary>
-    <CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="CategoryID", DataType:=3, Size:=4, FieldNumber:=2), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="Discontinued", DataType:=11, Size:=2, FieldNumber:=4), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ProductID", DataType:=3, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=8), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ProductName", DataType:=202, Size:=40, FieldNumber:=16), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="QuantityPerUnit", DataType:=202, Size:=20, FieldNumber:=32), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ReorderLevel", DataType:=2, Size:=2, FieldNumber:=64), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="SupplierID", DataType:=3, Size:=4, FieldNumber:=128), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitPrice", DataType:=6, Size:=8, FieldNumber:=256), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitsInStock", DataType:=2, Size:=2, FieldNumber:=512), _
-    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitsOnOrder", DataType:=2, Size:=2, FieldNumber:=1024)> _
+    <CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="CategoryID", DataType:=emDataType.dbLong, Size:=4, FieldNumber:=2), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="Discontinued", DataType:=System.Data.OleDb.OleDbType.Boolean, Size:=2, FieldNumber:=4), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ProductID", DataType:=emDataType.dbLong, Size:=4, IsPrimaryKey:=True, AutoIncremental:=True, NonUpdatable:=True, FieldNumber:=8), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ProductName", DataType:=emDataType.dbText, Size:=40, FieldNumber:=16), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="QuantityPerUnit", DataType:=emDataType.dbText, Size:=20, FieldNumber:=32), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="ReorderLevel", DataType:=System.Data.OleDb.OleDbType.SmallInt, Size:=2, FieldNumber:=64), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="SupplierID", DataType:=emDataType.dbLong, Size:=4, FieldNumber:=128), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitPrice", DataType:=System.Data.OleDb.OleDbType.Currency, Size:=8, FieldNumber:=256), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitsInStock", DataType:=System.Data.OleDb.OleDbType.SmallInt, Size:=2, FieldNumber:=512), _
+    CXDBInfoAttribute(DBTableName:="Products", DBFieldName:="UnitsOnOrder", DataType:=System.Data.OleDb.OleDbType.SmallInt, Size:=2, FieldNumber:=1024)> _
     Public Class ProductReq
         Implements IRequestObject
         Implements System.ICloneable
