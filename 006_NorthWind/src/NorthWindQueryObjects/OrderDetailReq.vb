@@ -24,9 +24,9 @@ Namespace NorthWindQueryObjects
         NonUpdatable:=True, FieldNumber:=16)> <CXDBInfo(DBTableName:="Order Details", DBFieldName:="UnitPrice", _
         DataType:=System.Data.OleDb.OleDbType.Currency, Size:=8, FieldNumber:=64)> Public Class OrderDetailReq
         Implements IRequestObject, ICloneable
-        Private mstrConnectString As String '.$.'
-        Private mlngShowedFields As emOrderDetailFields '.$.'
-        Private mblnIncludeChildren As Boolean = False '.$.'
+        Private mstrConnectString As String
+        Private mlngShowedFields As emOrderDetailFields
+        Private mblnIncludeChildren As Boolean = False
 
 
         Public Property Filters() As CXFilters Implements _
@@ -57,7 +57,7 @@ Namespace NorthWindQueryObjects
             End Set
         End Property
 
-        Private mobjFilters As CXFilters '.$.'
+        Private mobjFilters As CXFilters
 
         ''' <summary>
         ''' Every method opens its own connection from this string.
