@@ -175,12 +175,10 @@ Public Class frmMain
     End Function
     Public Function CreateObjectEx(ByVal ObjectName As String) As Object Implements VelreLor.Windows.Forms.IMainApp.CreateObjectEx
         Dim objSharedDBFunctionsAssembly As System.Reflection.Assembly
-        Dim obj As Object
         objSharedDBFunctionsAssembly = GetType(NorthWind.CXSharedDBFunctions).Module.Assembly
         ' For example, ObjectName "Orders" gives "NorthWind.NorthWindQueryObjects.OrdersReq". An
         ' unknown name makes CreateInstance return Nothing.
-        obj = objSharedDBFunctionsAssembly.CreateInstance(Me.ApplicationName + "." + Me.ApplicationName + "QueryObjects." + ObjectName + "Req")
-        Return obj
+        Return objSharedDBFunctionsAssembly.CreateInstance(Me.ApplicationName + "." + Me.ApplicationName + "QueryObjects." + ObjectName + "Req")
     End Function
 
     Public Function LoadForm(ByVal ObjectName As String, ByVal param As Object, Optional ByVal lngPos As Long = 0, Optional ByVal ReqObject As System.ICloneable = Nothing, Optional ByVal GridCaller As VelreLor.Windows.Forms.CXWinFormBase = Nothing) As VelreLor.Windows.Forms.CXWinFormBase Implements VelreLor.Windows.Forms.IMainApp.LoadForm

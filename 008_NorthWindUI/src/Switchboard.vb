@@ -122,7 +122,6 @@ Public Class Switchboard
 
         Dim strKey As String
         Dim objNode As ExplorerBarGroup
-        Dim objTest As ExplorerBarGroup
         Dim objPic As System.Drawing.Image
         Dim strText As String
 
@@ -141,8 +140,7 @@ Public Class Switchboard
         ' Groups.Item throws when the key is absent, and that exception is what triggers
         ' creating the group.
         Try
-            objTest = Me.ebMain.Groups.Item(strKey)
-            Return objTest
+            Return Me.ebMain.Groups.Item(strKey)
         Catch
             objNode = New ExplorerBarGroup
             With objNode

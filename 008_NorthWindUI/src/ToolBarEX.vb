@@ -262,10 +262,7 @@ Public Class ToolbarEx
         ' Purpose        - Cast component to cx idoc interface.
         '  Input         - objForm as CXWinFormBase
 
-        Dim interfaceObject As IDataForm
-
-        interfaceObject = CType(objForm, IDataForm)
-        Return interfaceObject
+        Return CType(objForm, IDataForm)
     End Function
 
     ''' <summary>

@@ -21,8 +21,7 @@ Partial Public Class frmOrderDetail
 #Region " Code to DataBind the fields on the form "
     Public Overrides ReadOnly Property ObjectName() As String
         Get
-            Dim strObjectName As String = "OrderDetail"
-            Return (strObjectName)
+            Return "OrderDetail"
         End Get
     End Property
 
