@@ -192,9 +192,9 @@ Public Class frmMain
             ' param is cast to String.
             objUI = objUIAssembly.CreateInstance(Me.ApplicationName + "UI.frm" + ObjectName)
             If TypeOf param Is System.Data.DataSet Then
-                CType(objUI, VelreLor.Windows.Forms.CXDataForm).Initialize(CType(Me, VelreLor.Windows.Forms.IMainApp), CType(param, System.Data.DataSet), lngPos, ReqObject)
+                CType(objUI, VelreLor.Windows.Forms.CXDataForm).Initialize(Me, CType(param, System.Data.DataSet), lngPos, ReqObject)
             Else
-                CType(objUI, VelreLor.Windows.Forms.CXDataForm).Initialize(CType(Me, VelreLor.Windows.Forms.IMainApp), CType(param, String))
+                CType(objUI, VelreLor.Windows.Forms.CXDataForm).Initialize(Me, CType(param, String))
             End If
             If TypeOf objUI Is VelreLor.Windows.Forms.CXMdiChildForm Then
                 CType(objUI, VelreLor.Windows.Forms.CXMdiChildForm).MdiParent = Me
