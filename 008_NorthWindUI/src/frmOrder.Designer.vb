@@ -36,7 +36,7 @@ Partial Class frmOrder
     Friend WithEvents dtpShippedDate As VelreLor.Windows.Controls.CXDateTimePicker
     Friend WithEvents pnlMain As System.Windows.Forms.Panel
     Friend WithEvents lblShippedDate As System.Windows.Forms.Label
-    Friend WithEvents CustomerID As VelreLor.Windows.Controls.CXCaption
+    Friend WithEvents lblCustomerID As VelreLor.Windows.Controls.CXCaption
     Friend WithEvents txtFreight As System.Windows.Forms.TextBox
     Friend WithEvents lblFreight As System.Windows.Forms.Label
     Friend WithEvents txtShipPostalCode As System.Windows.Forms.TextBox
@@ -68,7 +68,7 @@ Partial Class frmOrder
         Me.txtOrderID = New System.Windows.Forms.TextBox
         Me.lblOrderID = New System.Windows.Forms.Label
         Me.cpfCustomerID = New VelreLor.Windows.Controls.CXPromptForm
-        Me.CustomerID = New VelreLor.Windows.Controls.CXCaption
+        Me.lblCustomerID = New VelreLor.Windows.Controls.CXCaption
         Me.dtpShippedDate = New VelreLor.Windows.Controls.CXDateTimePicker
         Me.lblShippedDate = New System.Windows.Forms.Label
         Me.txtFreight = New System.Windows.Forms.TextBox
@@ -207,12 +207,12 @@ Partial Class frmOrder
         Me.cpfCustomerID.Size = New System.Drawing.Size(360, 21)
         Me.cpfCustomerID.TabIndex = 32
         '
-        'CustomerID
+        'lblCustomerID
         '
-        Me.CustomerID.Location = New System.Drawing.Point(11, 29)
-        Me.CustomerID.Name = "CustomerID"
-        Me.CustomerID.Size = New System.Drawing.Size(73, 17)
-        Me.CustomerID.TabIndex = 52
+        Me.lblCustomerID.Location = New System.Drawing.Point(11, 29)
+        Me.lblCustomerID.Name = "lblCustomerID"
+        Me.lblCustomerID.Size = New System.Drawing.Size(73, 17)
+        Me.lblCustomerID.TabIndex = 52
         '
         'dtpShippedDate
         '
@@ -281,7 +281,7 @@ Partial Class frmOrder
         '
         'pnlMain
         '
-        Me.pnlMain.Controls.AddRange(New System.Windows.Forms.Control() {Me.cboEmployeeID, Me.lblEmployeeID, Me.dtpOrderDate, Me.lblOrderDate, Me.dtpRequiredDate, Me.lblRequiredDate, Me.txtOrderID, Me.lblOrderID, Me.cpfCustomerID, Me.CustomerID, Me.txtFreight, Me.lblFreight, Me.ShippingDetails__})
+        Me.pnlMain.Controls.AddRange(New System.Windows.Forms.Control() {Me.cboEmployeeID, Me.lblEmployeeID, Me.dtpOrderDate, Me.lblOrderDate, Me.dtpRequiredDate, Me.lblRequiredDate, Me.txtOrderID, Me.lblOrderID, Me.cpfCustomerID, Me.lblCustomerID, Me.txtFreight, Me.lblFreight, Me.ShippingDetails__})
         Me.pnlMain.Location = New System.Drawing.Point(0, 0)
         Me.pnlMain.Name = "pnlMain"
         Me.pnlMain.Size = New System.Drawing.Size(392, 264)

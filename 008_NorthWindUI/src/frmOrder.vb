@@ -84,7 +84,7 @@ Partial Class frmOrder
         FormatControl(cboShipVia, "ShipVia", lblShipVia, "DataFormat", "Mask")
         FormatControl(txtShipRegion, "ShipRegion", lblShipRegion, "DataFormat", "Mask")
         FormatControl(txtOrderID, "OrderID", lblOrderID, "DataFormat", "Mask")
-        FormatControl(cpfCustomerID, "CustomerID", CustomerID, "DataFormat", "Mask")
+        FormatControl(cpfCustomerID, "CustomerID", lblCustomerID, "DataFormat", "Mask")
         FormatControl(dtpShippedDate, "ShippedDate", lblShippedDate, "DataFormat", "Mask")
         FormatControl(txtFreight, "Freight", lblFreight, "DataFormat", "Mask")
         FormatControl(txtShipPostalCode, "ShipPostalCode", , "DataFormat", "Mask")
