@@ -206,9 +206,9 @@ Public Class CategoryForm
 		If bInsert Then
 			' The UpdateType codes used on this page are 0 for insert, 1 for update and 2 for
 			' delete.
-			objNode.SetAttribute("UpdateType", 0)
+			objNode.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
 		Else
-			objNode.SetAttribute("UpdateType", 1)
+			objNode.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 
 		End If
 
@@ -249,7 +249,7 @@ Public Class CategoryForm
 
 		' Append the <root> element to be the root element for the document
 		objNode = objXml.AppendChild(objXml.CreateElement("root"))
-		objNode.SetAttribute("UpdateType", 1)
+		objNode.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
 		'CategoryID
 		objElement = objNode.AppendChild(objXml.CreateElement("CategoryID"))
 		objElement.SetAttribute("val", CType(e.Item.FindControl("Product___CategoryIDE"), VelreLor.ASPNet.WebControls.DropdownListEx).SelectedValue)
@@ -367,7 +367,7 @@ Public Class CategoryForm
 
 		' Append the <root> element to be the root element for the document
 		objNode = objXml.AppendChild(objXml.CreateElement("root"))
-		objNode.SetAttribute("UpdateType", 2)
+		objNode.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
 
 		' Identifier
 		objElement = objNode.AppendChild(objXml.CreateElement("OLD___ProductID"))

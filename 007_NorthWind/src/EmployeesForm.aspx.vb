@@ -217,9 +217,9 @@ Public Class EmployeesForm
             blnInsert = False
         End Try
         If blnInsert Then
-            objRootNode.SetAttribute("UpdateType", CStr(0))
+            objRootNode.SetAttribute("UpdateType", CStr(CXUpdateType.cxuInsert))
         Else
-            objRootNode.SetAttribute("UpdateType", CStr(1))
+            objRootNode.SetAttribute("UpdateType", CStr(CXUpdateType.cxuUpdate))
         End If
 
         Dim objNode As System.Xml.XmlElement = objRootNode.AppendChild(objDoc.CreateElement("LastName"))

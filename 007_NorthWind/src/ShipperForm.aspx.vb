@@ -127,9 +127,9 @@ Public Class ShipperForm
             isInsert = False
         End Try
         If isInsert Then
-            root.SetAttribute("UpdateType", 0)
+            root.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            root.SetAttribute("UpdateType", 1)
+            root.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         Dim xmlElement As System.Xml.XmlElement

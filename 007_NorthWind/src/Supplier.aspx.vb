@@ -139,7 +139,7 @@ Public Class Supplier
         Dim xmlUpdateData As System.Xml.XmlDocument = New System.Xml.XmlDocument()
 
         Dim root As System.Xml.XmlElement = xmlUpdateData.AppendChild(xmlUpdateData.CreateElement("root"))
-        root.SetAttribute("UpdateType", 1)
+        root.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         Dim xmlElement As System.Xml.XmlElement
         xmlElement = root.AppendChild(xmlUpdateData.CreateElement("Address"))
         xmlElement.SetAttribute("val", DirectCast(e.Item.FindControl("Supplier___AddressE"), TextBox).Text)
@@ -200,7 +200,7 @@ Public Class Supplier
         Dim root As System.Xml.XmlElement = xmlUpdateData.AppendChild(xmlUpdateData.CreateElement("root"))
         ' UpdateType 2 is a delete, so only the key is sent. It is read from the row's TextBox
         ' "Supplier___SupplierID___".
-        root.SetAttribute("UpdateType", 2)
+        root.SetAttribute("UpdateType", CXUpdateType.cxuDelete)
         Dim xmlElement As System.Xml.XmlElement
         xmlElement = root.AppendChild(xmlUpdateData.CreateElement("OLD___SupplierID"))
         xmlElement.SetAttribute("val", DirectCast(e.Item.FindControl("Supplier___SupplierID___"), TextBox).Text)

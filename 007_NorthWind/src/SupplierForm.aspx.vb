@@ -158,9 +158,9 @@ Public Class SupplierForm
 
         If pblnInsert = True Then
             ' Insert is sent as UpdateType 0 and update as 1.
-            pxmlEle.SetAttribute("UpdateType", 0)
+            pxmlEle.SetAttribute("UpdateType", CXUpdateType.cxuInsert)
         Else
-            pxmlEle.SetAttribute("UpdateType", 1)
+            pxmlEle.SetAttribute("UpdateType", CXUpdateType.cxuUpdate)
         End If
 
         pxmlInner = pxmlEle.AppendChild(pxmlDoc.CreateElement("Address"))
