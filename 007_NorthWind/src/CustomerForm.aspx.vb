@@ -135,65 +135,65 @@ Public Class CustomerForm
         MyBase.BindData()
 
         'fill formulary controls
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Address") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Address") Then
             Customer___AddressX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Address")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("City") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("City") Then
             Customer___CityX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("City")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("CompanyName") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("CompanyName") Then
             Customer___CompanyNameX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("CompanyName")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("ContactName") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("ContactName") Then
             Customer___ContactNameX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("ContactName")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("ContactTitle") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("ContactTitle") Then
             Customer___ContactTitleX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("ContactTitle")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Country") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Country") Then
             Customer___CountryX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Country")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("CustomerID") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("CustomerID") Then
             Customer___CustomerIDX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("CustomerID")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Fax") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Fax") Then
             Customer___FaxX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Fax")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Phone") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Phone") Then
             Customer___PhoneX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Phone")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("PostalCode") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("PostalCode") Then
             Customer___PostalCodeX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("PostalCode")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Region") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Region") Then
             Customer___RegionX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Region")
         End If
 
         ' Column names here contain spaces ("Phone 2", "Fax 2", "Cell Phone", "Cell Phone 2"),
         ' while the save XML uses the same names without spaces.
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Phone 2") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Phone 2") Then
             Customer___Phone2X.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Phone 2")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Fax 2") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Fax 2") Then
             Customer___Fax2X.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Fax 2")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Cell Phone") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Cell Phone") Then
             Customer___CellPhoneX.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Cell Phone")
         End If
 
-        If Not CType(mobjDS.Tables(0).Rows(0), System.Data.DataRow).IsNull("Cell Phone 2") Then
+        If Not mobjDS.Tables(0).Rows(0).IsNull("Cell Phone 2") Then
             Customer___CellPhone2X.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Cell Phone 2")
         End If
 

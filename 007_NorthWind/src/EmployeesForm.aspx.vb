@@ -255,7 +255,7 @@ Public Class EmployeesForm
         objNode = objRootNode.AppendChild(objDoc.CreateElement("Notes"))
         objNode.SetAttribute("val", Me.Employees___NotesX.Text)
         objNode = objRootNode.AppendChild(objDoc.CreateElement("ReportsTo"))
-        objNode.SetAttribute("val", CType(Me.Employees___ReportsToX.SelectedValue, String))
+        objNode.SetAttribute("val", Me.Employees___ReportsToX.SelectedValue)
 
         ' The record being edited is identified by the ID stored in ViewState on first load, not
         ' by any form field. On insert no ID was stored, so this attribute carries none.
