@@ -113,7 +113,6 @@ Public Class CustomerForm
     End Property
 
     Public Overrides Function BindData() As VelreLor.Common.BusinessObject.BaseClass.IRequestObject
-        Dim objOrderReq As IRequestObject
         Dim objFilterPK As CXRangeFilter
 
         'Add Filters Values
@@ -197,8 +196,7 @@ Public Class CustomerForm
             Customer___CellPhone2X.Text = mobjDS.Tables(0).DefaultView.Item(0).Item("Cell Phone 2")
         End If
 
-        objOrderReq = mobjReq
-        Return objOrderReq
+        Return mobjReq
     End Function
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click

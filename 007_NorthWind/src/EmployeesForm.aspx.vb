@@ -107,9 +107,7 @@ Public Class EmployeesForm
     ''' </summary>
     Public Overrides ReadOnly Property ObjectName() As String
         Get
-            Dim strObject As String
-            strObject = "Employees"
-            Return strObject
+            Return "Employees"
         End Get
     End Property
 

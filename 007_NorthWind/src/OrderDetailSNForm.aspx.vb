@@ -97,7 +97,6 @@ Public Class OrderDetailSNForm
         ' The key filters are added to the request that InitRequestObject prepares, so it must run
         ' first.
         InitRequestObject()
-        Dim objReq As Common.BusinessObject.BaseClass.IRequestObject
         Dim objFilter As New Common.BusinessObject.Filters.CXRangeFilter
 
         With objFilter
@@ -142,8 +141,7 @@ Public Class OrderDetailSNForm
         If Not mobjDS.Tables(0).Rows(0).IsNull("OrderID") Then
             OrderDetailSN___OrderIDX.Text = CType(mobjDS.Tables(0).DefaultView(0).Item("OrderID"), String)
         End If
-        objReq = mobjReq
-        Return objReq
+        Return mobjReq
     End Function
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
