@@ -259,24 +259,24 @@ Namespace WebControls
 
             For Each objFilter In mobjFilters
                 ' Assigns Operator 
-                objFilter.Operator = CInt(CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Oper)))
+                objFilter.Operator = CInt(Page.Request.Form(objFilter.ColumnName & NAMETAG_Oper))
                 If CType(mobjLayout.Columns(objFilter.ColumnName), UserInterface.CXField).FieldControlCategory = VelreLor.Common.UserInterface.FieldControlCategoryEnum.clcValueListBox Then
 
                     ' Assigns Value1/Value2 
-                    If CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1)) <> NO_SELECT Then
-                        objFilter.Value1 = CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1))
+                    If Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1) <> NO_SELECT Then
+                        objFilter.Value1 = Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1)
                     End If
-                    If CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2)) <> NO_SELECT Then
-                        objFilter.Value2 = CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2))
+                    If Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2) <> NO_SELECT Then
+                        objFilter.Value2 = Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2)
                     End If
                 Else
                     ' Text inputs are copied as typed. A blank input gives an empty string.
-                    objFilter.Value1 = CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1))
-                    objFilter.Value2 = CStr(Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2))
+                    objFilter.Value1 = Page.Request.Form(objFilter.ColumnName & NAMETAG_Value1)
+                    objFilter.Value2 = Page.Request.Form(objFilter.ColumnName & NAMETAG_Value2)
                 End If
                 ' Must stay last in the loop, because the form fields above are keyed by the
                 ' layout column name, not by the database name set here.
-                objFilter.ColumnName = CStr(CType(mobjLayout.Columns(objFilter.ColumnName), UserInterface.CXField).dbName)
+                objFilter.ColumnName = CType(mobjLayout.Columns(objFilter.ColumnName), UserInterface.CXField).dbName
 
             Next
 

@@ -68,7 +68,7 @@ Namespace WebControls
                 Not DataTextField = "" And Not SelectedValue Is Nothing Then
                 ' Apostrophes are doubled, so O'Neil becomes 'O''Neil'. The comparison is done as
                 ' text.
-                dsView.RowFilter = "[" & DataValueField & "]='" & CStr("" & SelectedValue).Replace("'", "''") & "'"
+                dsView.RowFilter = "[" & DataValueField & "]='" & ("" & SelectedValue).Replace("'", "''") & "'"
                 With dsView
                     If .Count > 0 Then
                         writer.Write(HttpUtility.HtmlEncode(.Item(0).Item(DataTextField)))
