@@ -149,7 +149,7 @@ Namespace WebControls
                     strCat = CssTypeEnum.cteEvenRow
                 End If
                 table &= "<tr>"
-                table &= GetTDTagWithCss(strCat) & "<INPUT name=" & objFilter.ColumnName & "_dbName style=""VISIBILITY: hidden;"" type=""text"" value=""" & _
+                table &= GetTDTagWithCss(strCat) & "<INPUT name=" & objFilter.ColumnName & NAMETAG_DB & " style=""VISIBILITY: hidden;"" type=""text"" value=""" & _
                         CType(mobjLayout.Columns(objFilter.ColumnName), UserInterface.CXField).dbName & """>" & _
                                mobjApp.LoadResString(CType(mobjLayout.Columns(objFilter.ColumnName), UserInterface.CXField).FieldCaption) & _
                        "</td>"
@@ -188,7 +188,7 @@ Namespace WebControls
 
             ' "Value%%" is a placeholder that Render replaces with the real field suffix.
             html = "<SELECT Name=""" & strColName & "Value%%"" style=""WIDTH: 100%"">"
-            html &= "<Option Value=""-99999"">&lt;None&gt;</Option>"
+            html &= "<Option Value=""" & NO_SELECT & """>&lt;None&gt;</Option>"
             For Each rowObj In lookupDs.Tables(0).Rows
                 html &= "<Option Value=""" & HttpUtility.HtmlEncode(rowObj(0)) & _
                            """>" & HttpUtility.HtmlEncode(rowObj(1)) & "</Option>"

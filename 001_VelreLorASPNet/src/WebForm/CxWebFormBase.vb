@@ -122,7 +122,7 @@ Namespace WebForm
 		''' </summary>
 		Protected Sub ProcessSortExpression(ByVal objGrid As DataGrid, _
 											ByVal strNewSortExpr As String)
-			Dim strSortDirection As String = ViewState("_" & strNewSortExpr), _
+			Dim strSortDirection As String = ViewState(CON_PREFIX & strNewSortExpr), _
 			 strCaption As String, _
 			 strNewSortExpression As String, _
 			 objDataGridColumn As DataGridColumn, strCurrentSortField As String, _
@@ -146,8 +146,8 @@ Namespace WebForm
 				strNewSortExpression = strNewSortExpr & " " & strSortDirection
 			End If
 
-			ViewState("_" & objGrid.ID & CON_SORT_EXPRESSION) = strNewSortExpression
-			ViewState("_" & strNewSortExpr) = strSortDirection
+			ViewState(CON_PREFIX & objGrid.ID & CON_SORT_EXPRESSION) = strNewSortExpression
+			ViewState(CON_PREFIX & strNewSortExpr) = strSortDirection
 
 			'Add triangle characters
 			strCaption = ViewState("CurrentCaption")
