@@ -21,7 +21,7 @@ Public Class CXMainProxy
 
     Public Sub New(ByVal strSitePath As String)
         mstrSitePath = strSitePath
-        mstrConnectString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & GetDBDirectory()
+        mstrConnectString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & GetDBPath()
         mobjLookupObject = New Lookup(mstrConnectString)
         mobjLayout = New CXLayoutFile
         mobjLayout.LoadLayout(Path.Combine(GetXMLDirectory(), ApplicationName & ".xml"))
@@ -30,7 +30,7 @@ Public Class CXMainProxy
     ''' <summary>
     ''' Returns the full path of nwind.mdb, or an empty string when no level has it.
     ''' </summary>
-    Private Function GetDBDirectory() As String
+    Private Function GetDBPath() As String
         Dim objDirInfo As DirectoryInfo
         Dim tmpdir As DirectoryInfo
 

@@ -24,18 +24,16 @@ Public Class frmMain
     ''' </summary>
     Private mlngSWPos As Integer
 
-    Private Function GetDBDirectory() As String
+    Private Function GetDBPath() As String
         Dim objDirInfo As DirectoryInfo
-        Dim booFoundDB As Boolean
         Dim tmpdir As DirectoryInfo
         tmpdir = New DirectoryInfo(Application.ExecutablePath).Parent
-        booFoundDB = True
         Do Until tmpdir Is Nothing
             For Each objDirInfo In tmpdir.GetDirectories
                 ' Only subfolders of each level are searched, not the level itself, so the file is
                 ' found as <level>\<subfolder>\nwind.mdb. The nearest level up from the program's
-                ' folder wins. booFoundDB is always True here, so the test is just File.Exists.
-                If File.Exists(objDirInfo.FullName + "\nwind.mdb") = booFoundDB Then
+                ' folder wins.
+                If File.Exists(objDirInfo.FullName + "\nwind.mdb") Then
                     Return objDirInfo.FullName + "\nwind.mdb"
                 End If
             Next
@@ -159,9 +157,8 @@ Public Class frmMain
 
     Public ReadOnly Property ConnectString() As String Implements VelreLor.Windows.Forms.IMainApp.ConnectString
         Get
-            ' Despite its name, GetDBDirectory returns the full path of nwind.mdb. It is called on
-            ' every read, so each read rescans the folders.
-            Return "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & GetDBDirectory() & ";Mode=Share Deny None;Extended Properties="""";Jet OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database Password="""";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False"
+            ' GetDBPath is called on every read, so each read rescans the folders.
+            Return "Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & GetDBPath() & ";Mode=Share Deny None;Extended Properties="""";Jet OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database Password="""";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False"
         End Get
     End Property
 
