@@ -25,7 +25,7 @@ Partial Class CXPicture
     Friend WithEvents ofdlg As System.Windows.Forms.OpenFileDialog
     Friend WithEvents tbCopy As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbbBar0 As System.Windows.Forms.ToolBarButton
-    Friend WithEvents imlToobar As System.Windows.Forms.ImageList
+    Friend WithEvents imlToolbar As System.Windows.Forms.ImageList
     Friend WithEvents tbCut As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbSelect As System.Windows.Forms.ToolBarButton
     Friend WithEvents tbClear As System.Windows.Forms.ToolBarButton
@@ -42,7 +42,7 @@ Partial Class CXPicture
         Me.tbCut = New System.Windows.Forms.ToolBarButton
         Me.tbCopy = New System.Windows.Forms.ToolBarButton
         Me.tbPaste = New System.Windows.Forms.ToolBarButton
-        Me.imlToobar = New System.Windows.Forms.ImageList(Me.components)
+        Me.imlToolbar = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -71,7 +71,7 @@ Partial Class CXPicture
         Me.tbMain.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbSelect, Me.tbClear, Me.tbbBar0, Me.tbCut, Me.tbCopy, Me.tbPaste})
         Me.tbMain.Divider = False
         Me.tbMain.DropDownArrows = True
-        Me.tbMain.ImageList = Me.imlToobar
+        Me.tbMain.ImageList = Me.imlToolbar
         Me.tbMain.Name = "tbMain"
         Me.tbMain.ShowToolTips = True
         Me.tbMain.Size = New System.Drawing.Size(216, 23)
@@ -111,12 +111,12 @@ Partial Class CXPicture
         Me.tbPaste.Tag = "Paste"
         Me.tbPaste.ToolTipText = "Paste"
         '
-        'imlToobar
+        'imlToolbar
         '
-        Me.imlToobar.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
-        Me.imlToobar.ImageSize = New System.Drawing.Size(16, 16)
-        Me.imlToobar.ImageStream = CType(resources.GetObject("imlToobar.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.imlToobar.TransparentColor = System.Drawing.Color.Transparent
+        Me.imlToolbar.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
+        Me.imlToolbar.ImageSize = New System.Drawing.Size(16, 16)
+        Me.imlToolbar.ImageStream = CType(resources.GetObject("imlToolbar.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlToolbar.TransparentColor = System.Drawing.Color.Transparent
         '
         'CXPicture
         '
