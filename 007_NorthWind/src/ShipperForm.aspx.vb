@@ -80,7 +80,6 @@ Public Class ShipperForm
     End Property
 
     Public Overrides Function BindData() As VelreLor.Common.BusinessObject.BaseClass.IRequestObject
-        Dim returnValue As VelreLor.Common.BusinessObject.BaseClass.IRequestObject
         InitRequestObject()
 
         ' The filter matches exactly one ShipperID, compared as Int32.
@@ -110,7 +109,7 @@ Public Class ShipperForm
         End If
 
 
-        Return returnValue
+        Return mobjReq
     End Function
 
 

@@ -57,7 +57,6 @@ Public Class Supplier
     End Property
 
     Public Overrides Function BindData() As VelreLor.Common.BusinessObject.BaseClass.IRequestObject
-        Dim returnValue As VelreLor.Common.BusinessObject.BaseClass.IRequestObject
         MyBase.BindData()
 
         ' Show all turns paging off, so the grid renders every row on one page.
@@ -73,7 +72,7 @@ Public Class Supplier
         dgSupplier.DataSource = mobjDS.Tables(0).DefaultView
         dgSupplier.DataBind()
 
-        Return returnValue
+        Return mobjReq
     End Function
 
     ''' <summary>
