@@ -212,7 +212,7 @@ Public Class DataGridDateTimePickerColumn
         ' The loop runs at least once, so the result is never below one FontHeight plus
         ' yMargin.
         While (indxVal <> -1)
-            indxVal = strVal.IndexOf("r\n", indxVal + 1)
+            indxVal = strVal.IndexOf(vbCrLf, indxVal + 1)
             cntVal += 1
         End While
         Return FontHeight * cntVal + yMargin
